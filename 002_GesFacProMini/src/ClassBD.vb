@@ -68,7 +68,7 @@ Public Class ClassBD
     ' ************************************************************************************
     ' ********** Crear una nueva conexión ************************************************
     ' ************************************************************************************
-    Public Function CrearConexion(abrirConexion As Boolean, iniciarTransaccion As Boolean, cadenaConexion As String) As Boolean
+    Public Function CrearConexion(abrirConexion As Boolean, Optional iniciarTransaccion As Boolean = True, Optional cadenaConexion As String = "") As Boolean
         Try
             ' crear
             If String.IsNullOrEmpty(cadenaConexion) Then
@@ -308,7 +308,7 @@ Public Class ClassBD
     ' ************************************************************************************
     ' ******************** Ejecutar un comando sql *************************************
     ' ************************************************************************************
-    Public Function EjecutarComandoConTrasaccion(generarConexion As Boolean, cerrarConexion As Boolean, conTransaccion As Boolean, finTransaccion As Boolean, Optional retornarUltimoId As Boolean = False, Optional cadenaConexion As String = "") As Integer
+    Public Function EjecutarComandoConTrasaccion(Optional generarConexion As Boolean = False, Optional cerrarConexion As Boolean = False, Optional conTransaccion As Boolean = True, Optional finTransaccion As Boolean = False, Optional retornarUltimoId As Boolean = False, Optional cadenaConexion As String = "") As Integer
         ' inicializar el respose
         Dim resp As Integer = 0
         ' crar la conexión

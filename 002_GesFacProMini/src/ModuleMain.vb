@@ -403,7 +403,7 @@ Public Module ModuleMain
                 End If
                 ' Days from today to the rental end. An end 20 days ahead gives 20, and the last
                 ' day gives 0. Earlier ends were already refused above.
-                AlquilerDiasRestantes = Math.Abs(DateDiff(DateInterval.Day, AlquilerFin, Now.ToShortDateString))
+                AlquilerDiasRestantes = Math.Abs(DateDiff(DateInterval.Day, CDate(AlquilerFin), CDate(Now.ToShortDateString)))
                 If AlquilerDiasRestantes <= 10 AndAlso AlquilerDiasRestantes <> 0 Then
                     Dim elTexto As String = AlquilerDiasRestantes.ToString
                 End If
