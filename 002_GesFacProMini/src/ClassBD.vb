@@ -298,6 +298,8 @@ Public Class ClassBD
             If conTransaccion Then transaccion.Rollback()
             ' cerrar la conección con la base de datos
             conexion.Close()
+            ' -1 marks the failure: a statement without a result also returns Nothing.
+            resp = -1
             MsgBox("Ha ocurrido un error al ejecutar una consulta a la base de datos.", MsgBoxStyle.Critical)
             SalvarError("ClassBD->EjecutarEscalarConTransaccion" & vbCrLf & comandoSql & vbCrLf & ex.Message)
         End Try

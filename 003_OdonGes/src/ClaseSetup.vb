@@ -262,7 +262,7 @@ Public Class ClaseSetup
     ''' <summary>
     ''' Returns "" both for a missing key and for a null VALOR1.
     ''' </summary>
-    Public ReadOnly Property Vertical(ByVal clave As String, ByVal enCreagestion As Boolean) As String
+    Public ReadOnly Property Vertical(ByVal clave As String, Optional ByVal enCreagestion As Boolean = False) As String
         Get
             Dim resp As String = ""
             Dim ROW As DataRow = Nothing

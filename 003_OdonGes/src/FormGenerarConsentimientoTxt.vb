@@ -269,7 +269,7 @@ Public Class FormGenerarConsentimientoTxt
                             Parrafo = New iTextSharp.text.Paragraph
                             Parrafo.Alignment = iTextSharp.text.Element.ALIGN_RIGHT
                             Parrafo.Font = iTextSharp.text.FontFactory.GetFont("Times", 12)
-                            Parrafo.Add(Trim(DV(i).Item("valor1")))
+                            Parrafo.Add(New iTextSharp.text.Chunk(Trim(DV(i).Item("valor1")), Parrafo.Font))
                             pdfDoc.Add(Parrafo)
                         End If
                     Next
@@ -290,13 +290,13 @@ Public Class FormGenerarConsentimientoTxt
         Parrafo.Font = iTextSharp.text.FontFactory.GetFont("Times", 20)
         Parrafo.Font.SetStyle("Bold")
         Parrafo.Font.SetStyle("Underline")
-        Parrafo.Add("CONSENTIMIENTO INFORMADO")
+        Parrafo.Add(New iTextSharp.text.Chunk("CONSENTIMIENTO INFORMADO", Parrafo.Font))
         pdfDoc.Add(Parrafo)
         Parrafo = New iTextSharp.text.Paragraph
         Parrafo.Alignment = iTextSharp.text.Element.ALIGN_CENTER
         Parrafo.Font = iTextSharp.text.FontFactory.GetFont("Times", 14)
         Parrafo.Font.SetStyle("Bold")
-        Parrafo.Add(LabelConsentimiento.Text)
+        Parrafo.Add(New iTextSharp.text.Chunk(LabelConsentimiento.Text, Parrafo.Font))
         pdfDoc.Add(Parrafo)
         For i As Integer = 1 To 1
             pdfDoc.Add(New iTextSharp.text.Paragraph(iTextSharp.text.Chunk.NEWLINE))
@@ -313,9 +313,9 @@ Public Class FormGenerarConsentimientoTxt
         ' With a guardian, the "PACIENTE:" prefix keeps the patient line apart from the guardian
         ' line that follows.
         If tutorId > 0 Then
-            Parrafo.Add(String.Format("PACIENTE: {0}", Cadena))
+            Parrafo.Add(New iTextSharp.text.Chunk(String.Format("PACIENTE: {0}", Cadena), Parrafo.Font))
         Else
-            Parrafo.Add(Cadena)
+            Parrafo.Add(New iTextSharp.text.Chunk(Cadena, Parrafo.Font))
         End If
 
         pdfDoc.Add(Parrafo)
@@ -335,13 +335,13 @@ Public Class FormGenerarConsentimientoTxt
             Cadena += tutorNombre
             If Not String.IsNullOrEmpty(tutorEdad) Then Cadena += String.Format(", de {0} años de edad", tutorEdad)
             If Not String.IsNullOrEmpty(tutorNIF) Then Cadena += String.Format(", con DNI {0}", tutorNIF)
-            Parrafo.Add(Cadena)
+            Parrafo.Add(New iTextSharp.text.Chunk(Cadena, Parrafo.Font))
             pdfDoc.Add(Parrafo)
 
             Parrafo = New iTextSharp.text.Paragraph
             Parrafo.Alignment = iTextSharp.text.Element.ALIGN_CENTER
             Parrafo.Font = iTextSharp.text.FontFactory.GetFont("Times", 12)
-            Parrafo.Add("como representante legal del paciente señalado")
+            Parrafo.Add(New iTextSharp.text.Chunk("como representante legal del paciente señalado", Parrafo.Font))
             pdfDoc.Add(Parrafo)
 
             For i As Integer = 1 To 1
@@ -352,7 +352,7 @@ Public Class FormGenerarConsentimientoTxt
         Parrafo = New iTextSharp.text.Paragraph
         Parrafo.Alignment = iTextSharp.text.Element.ALIGN_CENTER
         Parrafo.Font = iTextSharp.text.FontFactory.GetFont("Times", 12)
-        Parrafo.Add("D E C L A R O")
+        Parrafo.Add(New iTextSharp.text.Chunk("D E C L A R O", Parrafo.Font))
         pdfDoc.Add(Parrafo)
         For i As Integer = 1 To 1
             pdfDoc.Add(New iTextSharp.text.Paragraph(iTextSharp.text.Chunk.NEWLINE))
@@ -399,7 +399,7 @@ Public Class FormGenerarConsentimientoTxt
         Parrafo.Font = iTextSharp.text.FontFactory.GetFont("Times", 12)
         Parrafo.Font.SetStyle("Bold")
 
-        Parrafo.Add("AUTORIZO Y DOY MI CONSENTIMIENTO")
+        Parrafo.Add(New iTextSharp.text.Chunk("AUTORIZO Y DOY MI CONSENTIMIENTO", Parrafo.Font))
         pdfDoc.Add(Parrafo)
         For i As Integer = 1 To 6
             pdfDoc.Add(New iTextSharp.text.Paragraph(iTextSharp.text.Chunk.NEWLINE))
@@ -409,9 +409,9 @@ Public Class FormGenerarConsentimientoTxt
         Parrafo.Font = iTextSharp.text.FontFactory.GetFont("Times", 12)
         ' The guardian signs when a guardian name was loaded; otherwise the patient signs.
         If String.IsNullOrEmpty(tutorNombre) Then
-            Parrafo.Add(String.Format("Fdo.: {0}", pacienteNombre))
+            Parrafo.Add(New iTextSharp.text.Chunk(String.Format("Fdo.: {0}", pacienteNombre), Parrafo.Font))
         Else
-            Parrafo.Add(String.Format("Fdo.: {0}", tutorNombre))
+            Parrafo.Add(New iTextSharp.text.Chunk(String.Format("Fdo.: {0}", tutorNombre), Parrafo.Font))
         End If
 
         pdfDoc.Add(Parrafo)
@@ -429,7 +429,7 @@ Public Class FormGenerarConsentimientoTxt
         Parrafo = New iTextSharp.text.Paragraph
         Parrafo.Alignment = iTextSharp.text.Element.ALIGN_CENTER
         Parrafo.Font = iTextSharp.text.FontFactory.GetFont("Times", 12)
-        Parrafo.Add(CadenaFinal)
+        Parrafo.Add(New iTextSharp.text.Chunk(CadenaFinal, Parrafo.Font))
         pdfDoc.Add(Parrafo)
 
         ' The document must be closed before it is opened below, so the file is complete on disk.

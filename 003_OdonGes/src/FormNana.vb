@@ -61,7 +61,7 @@ Public Class FormNana
         Dim meses As Integer = 0
 
         ' Fecha1 is the start of tomorrow, so the "Fecha < @P_Fecha2" bound takes in all of today.
-        Fecha1 = DateAdd(DateInterval.Day, 1, Now.ToShortDateString)
+        Fecha1 = DateAdd(DateInterval.Day, 1, CDate(Now.ToShortDateString))
         meses = ComboBoxDesde.SelectedItem
         ' With 3 months chosen, the range runs from three months before tomorrow up to the end of
         ' today.

@@ -239,7 +239,7 @@ Module ModuleMain
                 Dim fFechaAcustica As Date = Nothing
                 Dim fFechaUltimaEjecucion As Date = Nothing
                 FechaHoy = Now.ToShortDateString
-                fFechaUltimaEjecucion = pConfiguracion.VerticalClave("FECHA ULTIMA EJECUCION", FechaHoy, False)
+                fFechaUltimaEjecucion = pConfiguracion.VerticalClave("FECHA ULTIMA EJECUCION", CStr(FechaHoy), False)
                 ' A stored last-run date later than today means the clock was set back, so the
                 ' program stops. When the key is missing, the default is FechaHoy itself and the
                 ' check passes.
