@@ -42,7 +42,7 @@ Public Class Form1
 
         Cursor = Cursors.WaitCursor
         Try
-            My.Computer.Network.DownloadFile("http://updates.example/proyectosupdate/" & appExe, carpetaOrigen & appExe, "", "", True, 100, True)
+            My.Computer.Network.DownloadFile("http://updates.example/proyectosupdate/" & appExe, carpetaOrigen & appExe, "", "", False, 100, True)
             Dim fileInfo As New IO.FileInfo(carpetaOrigen & appExe)
             LabelNuevaVersion.Text = "Ver.: " & fileInfo.LastWriteTime.Year.ToString.Substring(2, 2) & "." & fileInfo.LastWriteTime.Month & "." & fileInfo.LastWriteTime.Day
             fechaOrigen = fileInfo.LastWriteTime.Day.ToString & "/" & fileInfo.LastWriteTime.Month.ToString & "/" & fileInfo.LastWriteTime.Year.ToString
