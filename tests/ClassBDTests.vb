@@ -9,10 +9,11 @@ Public Class ClassBDTests
     Private ReadOnly bd As New ClassBD
     Private ReadOnly odonges As String
 
-    ''' <summary>Runs scripts/datos on an empty SystemDrive and returns that folder.</summary>
+    ''' <summary>Runs scripts/datos on an empty SystemDrive beside the tests and returns that folder.</summary>
     Private Shared Function DatosNuevos() As String
         Dim raiz As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
-        Dim carpeta As String = Path.Combine(Path.GetTempPath(), "datos-" & Guid.NewGuid.ToString("N"))
+        Dim carpeta As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "datos")
+        If Directory.Exists(carpeta) Then Directory.Delete(carpeta, True)
         Dim inicio As New ProcessStartInfo("bash", Path.Combine(raiz, "scripts", "datos")) With {.UseShellExecute = False}
         inicio.EnvironmentVariables("SystemDrive") = carpeta
         Using proceso As Process = Process.Start(inicio)
@@ -31,7 +32,7 @@ Public Class ClassBDTests
     Private Shared ReadOnly cierraMensajes As New Threading.Timer(
         Sub()
             For Each ventana As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
-                ventana.BeginInvoke(New Action(AddressOf ventana.Close))
+                If ventana.IsHandleCreated Then ventana.BeginInvoke(New Action(AddressOf ventana.Close))
             Next
         End Sub, Nothing, 500, 500)
 
