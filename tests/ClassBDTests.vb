@@ -5,36 +5,9 @@ Imports GesFacProMini
 ''' builds from the shipped schema. Each test works on fresh copies of the empty databases; ccMain names the billing one.
 ''' </summary>
 Public Class ClassBDTests
-    Private Shared ReadOnly unidad As String = DatosNuevos()
+    Private Shared ReadOnly unidad As String = Entorno.Unidad
     Private ReadOnly bd As New ClassBD
     Private ReadOnly odonges As String
-
-    ''' <summary>Runs scripts/datos on an empty SystemDrive beside the tests and returns that folder.</summary>
-    Private Shared Function DatosNuevos() As String
-        Dim raiz As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
-        Dim carpeta As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "datos")
-        If Directory.Exists(carpeta) Then Directory.Delete(carpeta, True)
-        Dim inicio As New ProcessStartInfo("bash", Path.Combine(raiz, "scripts", "datos")) With {.UseShellExecute = False}
-        inicio.EnvironmentVariables("SystemDrive") = carpeta
-        Using proceso As Process = Process.Start(inicio)
-            proceso.WaitForExit()
-        End Using
-        Return carpeta
-    End Function
-
-    Private Shared Function Copia(carpeta As String, inicial As String) As String
-        Dim archivo As String = carpeta & Guid.NewGuid.ToString("N") & ".accdb"
-        File.Copy(carpeta & "Base\" & inicial, archivo)
-        Return "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & archivo & ";" & ModuleMain.pCredenciales
-    End Function
-
-    ''' <summary>A message box the code shows on an error is closed at once, so a failing test fails instead of waiting.</summary>
-    Private Shared ReadOnly cierraMensajes As New Threading.Timer(
-        Sub()
-            For Each ventana As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
-                If ventana.IsHandleCreated Then ventana.BeginInvoke(New Action(AddressOf ventana.Close))
-            Next
-        End Sub, Nothing, 500, 500)
 
     Public Sub New()
         ModuleMain.carpetaDatos = unidad & "\Lanletec\CreaGestion\"
