@@ -38,16 +38,42 @@ Public Class ClassImpresion
     ''' <summary>
     ''' The fonts are created once per instance and reused for every page.
     ''' </summary>
-    Private ReadOnly Fuente6 As New Drawing.Font("arial", 6, FontStyle.Regular)
-    Private ReadOnly Fuente8 As New Drawing.Font("arial", 8, FontStyle.Regular)
-    Private ReadOnly Fuente9 As New Drawing.Font("arial", 9, FontStyle.Regular)
-    Private ReadOnly Fuente10 As New Drawing.Font("arial", 10, FontStyle.Regular)
-    Private ReadOnly Fuente10B As New Drawing.Font("arial", 10, FontStyle.Bold)
-    Private ReadOnly Fuente11 As New Drawing.Font("arial", 11, FontStyle.Regular)
-    Private ReadOnly Fuente14 As New Drawing.Font("Arial", 14, FontStyle.Regular)
-    Private ReadOnly Fuente16 As New Drawing.Font("arial", 16, FontStyle.Regular)
-    Private ReadOnly FuenteCourier10 As New Drawing.Font("courier new", 10, FontStyle.Bold)
-    Private ReadOnly FuenteD As New Drawing.Font("Arial Narrow", 20, FontStyle.Bold)
+    Private ReadOnly Fuente6 As Drawing.Font = FuenteMm("arial", 6, FontStyle.Regular)
+    Private ReadOnly Fuente8 As Drawing.Font = FuenteMm("arial", 8, FontStyle.Regular)
+    Private ReadOnly Fuente9 As Drawing.Font = FuenteMm("arial", 9, FontStyle.Regular)
+    Private ReadOnly Fuente10 As Drawing.Font = FuenteMm("arial", 10, FontStyle.Regular)
+    Private ReadOnly Fuente10B As Drawing.Font = FuenteMm("arial", 10, FontStyle.Bold)
+    Private ReadOnly Fuente11 As Drawing.Font = FuenteMm("arial", 11, FontStyle.Regular)
+    Private ReadOnly Fuente14 As Drawing.Font = FuenteMm("Arial", 14, FontStyle.Regular)
+    Private ReadOnly Fuente16 As Drawing.Font = FuenteMm("arial", 16, FontStyle.Regular)
+    Private ReadOnly FuenteCourier10 As Drawing.Font = FuenteMm("courier new", 10, FontStyle.Bold)
+    Private ReadOnly FuenteD As Drawing.Font = FuenteMm("Arial Narrow", 20, FontStyle.Bold)
+
+    ''' <summary>
+    ''' What PageUnit = Millimeter does, for all the drawing that follows. Mono's libgdiplus places and
+    ''' measures text in the device's own unit whatever PageUnit says (lines and images follow it), so
+    ''' under Mono the millimetres go into the world transform over that unit instead: points in a print
+    ''' job (whose Graphics has no visible clip), pixels in a preview. Fonts are then given in
+    ''' millimetres (FuenteMm), which the transform scales like the rest, as on Windows.
+    ''' </summary>
+    Public Shared Sub PaginaEnMilimetros(g As Graphics)
+        If Type.GetType("Mono.Runtime") Is Nothing Then
+            g.PageUnit = GraphicsUnit.Millimeter
+        Else
+            Dim impresora As Boolean = g.IsVisibleClipEmpty
+            g.PageUnit = If(impresora, GraphicsUnit.Point, GraphicsUnit.Pixel)
+            Dim escala As Single = If(impresora, 72, g.DpiX) / 25.4F
+            ' Mono draws every page of a job on the same Graphics, so the transform is set, not added to.
+            g.Transform = New Drawing2D.Matrix(escala, 0, 0, escala, 0, 0)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The font of that size in points, measured in millimetres (see PaginaEnMilimetros).
+    ''' </summary>
+    Public Shared Function FuenteMm(nombre As String, puntos As Single, estilo As FontStyle) As Font
+        Return New Font(nombre, puntos * 25.4F / 72, estilo, GraphicsUnit.World)
+    End Function
 
     ''' <summary>
     ''' Each setting overrides its default only when present and numeric, and CInt rounds decimal
@@ -231,7 +257,7 @@ Public Class ClassImpresion
 
         ' Every coordinate and every MeasureString result below is in millimetres, so this must be
         ' set before anything is measured or drawn.
-        L.PageUnit = GraphicsUnit.Millimeter
+        PaginaEnMilimetros(L)
 
 
         ' The page template is drawn first so that all text lands on top of it.
@@ -629,7 +655,7 @@ Public Class ClassImpresion
             If entidad.TipoDoc = "F" AndAlso Not sinPrecios Then
                 PosY = 270 - 18
                 Dim Pendiente As Single = 0.0
-                Dim FuenteCent As New Font("courier new", 9, FontStyle.Bold)
+                Dim FuenteCent As Font = FuenteMm("courier new", 9, FontStyle.Bold)
                 Pendiente = Math.Round(entidad.Pendiente, gNumDecimales)
                 ' Pendiente is rounded first, so with 2 decimals a leftover of 0.004 counts as
                 ' settled. A negative total marks a credit, hence ABONADO or ABONO instead of
@@ -790,7 +816,7 @@ Public Class ClassImpresion
         LineaAlto = 0
         desY = desYoriginal
 
-        L.PageUnit = GraphicsUnit.Millimeter
+        PaginaEnMilimetros(L)
 
 
         ' Each pass draws one half of the sheet: first the original at desYoriginal, then the copy
@@ -1216,7 +1242,7 @@ Public Class ClassImpresion
                 If entidad.TipoDoc = "F" AndAlso Not sinPrecios Then
                     PosY = 120
                     Dim Pendiente As Single = 0.0
-                    Dim FuenteCent As New Font("courier new", 9, FontStyle.Bold)
+                    Dim FuenteCent As Font = FuenteMm("courier new", 9, FontStyle.Bold)
                     Pendiente = Math.Round(entidad.Pendiente, gNumDecimales)
                     If Pendiente = 0.0 Then
                         If CSng(Math.Round(entidad.Total, gNumDecimales)) >= 0.0 Then

@@ -44,6 +44,8 @@ Public Class FormVisorDocumento
 
     Private Sub Imprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnImprimir.Click
         EstablecerImpresora()
+        ' Mono's preview leaves its own controller on pd, which would draw the job into the preview again.
+        pd.PrintController = New System.Drawing.Printing.StandardPrintController
 
         If formato = "A4" Then
 
