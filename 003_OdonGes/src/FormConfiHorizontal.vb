@@ -112,6 +112,8 @@ Public Class FormConfiHorizontal
         End If
         ' ---
 
+        ' Mono leaves the row being edited in the grid outside the table until it is ended
+        Me.BindingContext(Dgv.DataSource).EndCurrentEdit()
         Dim dt As DataTable = DScomun.Tables("CONFI_HORIZONTAL").GetChanges
 
         ' GetChanges returns Nothing when the table has no pending edits, so nothing is saved in

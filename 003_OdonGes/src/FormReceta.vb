@@ -53,11 +53,11 @@ Public Class FormReceta
 
     Private Sub Pd_PrintPage_Evento_RecetaDelantera(sender As Object, e As PrintPageEventArgs)
         ' Same font name and size as the on-screen text.
-        Dim Letra As New Font(TextBox1.Font.Name, TextBox1.Font.Size)       ' Esta es la letra mas ligera y más pequeña y por defecto 12
+        Dim Letra As Font = GesFacProMini.ClassImpresion.FuenteMm(TextBox1.Font.Name, TextBox1.Font.Size, FontStyle.Regular)       ' Esta es la letra mas ligera y más pequeña y por defecto 12
         Dim g As Graphics = e.Graphics
         Dim unidadesDePagina = g.PageUnit
-        g.PageUnit = GraphicsUnit.Millimeter
-        Dim FuenteRecuadroSerieNumero As New Font("arial", 10)
+        GesFacProMini.ClassImpresion.PaginaEnMilimetros(g)
+        Dim FuenteRecuadroSerieNumero As Font = GesFacProMini.ClassImpresion.FuenteMm("arial", 10, FontStyle.Regular)
         Dim TextoParaImprimir As String = ""
         ' Height of one letterhead line in millimetres, since the page unit was switched just
         ' above.
