@@ -39,7 +39,7 @@ Public Class ClasePrintDGV
         Dim doc As New PrintDocument
         doc.DocumentName = titulo
         If apaisado AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then
-            ' Mono lays the page out apaisada and also asks CUPS for landscape, which turns it once more: there the
+            ' Mono lays the page out in landscape and also asks CUPS for landscape, which turns it once more: there the
             ' paper itself is turned instead
             Dim papel As PaperSize = doc.DefaultPageSettings.PaperSize
             doc.DefaultPageSettings.PaperSize = New PaperSize(papel.PaperName, papel.Height, papel.Width)
