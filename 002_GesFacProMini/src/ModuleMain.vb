@@ -102,7 +102,29 @@ Public Module ModuleMain
     Public Property UsoDeTarjetasRegalo() As Boolean = False
     Public Property MostrarMensaje() As Boolean = True
     '-----------------------------------------------------------------------------------------
+    ''' <summary>
+    ''' Standalone start, what InicializarGesFacProMini asks the user to run: the first run (empty database, CIF,
+    ''' trial start date) and the reset of the document counters on a change of year, then the usual start-up,
+    ''' whose result is shown. There is no main window: the billing forms open from the linked application.
+    ''' </summary>
     Sub Main()
+        DScomun = New DataSet
+        cDatos = New ClassBD()
+        pConfiguracion = New ClaseSetup
+        If My.Computer.FileSystem.DirectoryExists(carpetaLocal) AndAlso CargarSetUpPuestoXml() AndAlso cDatos.ProbarConexion(ccMain) = "OK" AndAlso pConfiguracion.CargarVertical() Then
+            If pConfiguracion.ComprobarPrimeraEjecucion Then PrimeraEjecucion()
+            respVertical = pConfiguracion.Vertical("AÑO EN CURSO FORMATO 9999")
+            '- CAMBIO DE AÑO: LOS CONTADORES DE LOS DOCUMENTOS EMPIEZAN DE NUEVO (SOLO CON LICENCIA DE USO)
+            If respVertical <> "" AndAlso respVertical <> Now.Year.ToString AndAlso Proteccion() Then
+                cDatos.comandoSql = "UPDATE CONTADORES SET Numero=@pNumero,NumerosLibres=@pNumerosLibres"
+                cDatos.listaParametros = New Dictionary(Of String, Object) From {{"@pNumero", 0}, {"@pNumerosLibres", ""}}
+                If cDatos.EjecutarComando(False, "") > 0 Then pConfiguracion("AÑO EN CURSO FORMATO 9999", "APLICACION", "TEXT") = Now.Year.ToString
+            End If
+        End If
+        Dim resp As String = InicializarGesFacProMini()
+        If resp = "OK" Then resp = String.Format("{0} está inicializado y listo para usarse desde la aplicación vinculada.", nombreApp)
+        If resp <> "" Then MessageBox.Show(resp, nombreApp, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        SalirApp()
     End Sub
 
     ''' <summary>
@@ -452,7 +474,24 @@ Public Module ModuleMain
         End If
     End Function
 
+    ''' <summary>
+    ''' As the linked application's first run: the empty database over the working one, the company's CIF (which the
+    ''' licence check needs) and the trial start date, written as yesterday because a count of 0 days is an ended trial.
+    ''' </summary>
     Private Sub PrimeraEjecucion()
+        Try
+            My.Computer.FileSystem.CopyFile(carpetaBase & nombreBaseDatosVacia, carpetaDatos & nombreBBDD, True)
+        Catch ex As Exception
+            MsgBox("Se ha producido un error al inicializar la base de datos.", MsgBoxStyle.Information)
+        End Try
+        pConfiguracion.CargarVertical()
+        Dim elCIF As String = InputBox("Número de Identificación Fiscal de la empresa (CIF o NIF)", String.Format("Primera ejecución de {0}", nombreApp)).Trim
+        If elCIF.Length < 5 Then
+            MsgBox("No se puede continuar si no se facilita el CIF o NIF de la empresa.", MsgBoxStyle.Critical)
+            End
+        End If
+        pConfiguracion("CIF", "DATOS EMPRESA", "TEXT") = elCIF.ToUpper
+        pConfiguracion("CLAVE PRIMARIA", "_OCULTO", "TEXT") = New claseRegistro().Encriptar(Format(DateAdd(DateInterval.Day, -1, Now), "ddMMyyyyHHmmss"))
     End Sub
 
     Public Sub InicializarVariablesGlobales()
