@@ -711,7 +711,6 @@ Public Class ClassFactura
                         comandoSql = "UPDATE CLIENTES SET ImportePendiente=ImportePendiente-@pImportePendiente WHERE Id=@pId"
                         listaParametros = New Dictionary(Of String, Object)
                         With listaParametros
-                            .Add("@pImporteFacturado", linea.Importe)
                             .Add("@pImportePendiente", linea.Importe)
                             .Add("@pId", entidad.IdCliente)
                         End With
