@@ -138,5 +138,7 @@ INSERT INTO IMPUESTOS (Valor) VALUES (0), (3), (7), (9.5), (15), (20);
 INSERT INTO FAMILIAS (Id, Descripcion) VALUES (1, 'GENERAL');
 INSERT INTO SUBFAMILIAS (Id, IdFamilia, Descripcion) VALUES (1, 1, 'GENERAL');
 INSERT INTO ALMACENES (Id, Descripcion) VALUES (1, 'PRINCIPAL');
+-- Articles up to Id 10 are kept out of the article search (FormAlmacen, Id>10): the first article gets Id 11.
+INSERT INTO sqlite_sequence (name, seq) VALUES ('ALMACEN', 10);
 INSERT INTO CONTADORES (Documento, Numero, NumerosLibres) VALUES
   ('FACTURA_DOCUMENTO', 0, ''), ('FACTURA', 0, ''), ('PRESUPUESTO', 0, ''), ('CAJA', 0, ''), ('BONO', 0, ''), ('TARJETA_REGALO', 0, '');
