@@ -315,7 +315,7 @@ Public Class FormCobrosPagos
                 pendiente = Math.Round(pendiente, gNumDecimales) + Math.Abs(suministradoRedondeado)
             End If
             ' The dialog closes as soon as the document is settled.
-            If pendiente = 0 Then
+            If Math.Round(pendiente, gNumDecimales) = 0 Then
                 Close()
             Else
                 PrepararInterfaz()
