@@ -232,6 +232,7 @@ Partial Public Class FormDFactura
                 cFactura.entidad.Cliente = cFactura.entidadTitular.NombreRazon
                 clienteTipoPVP = cFactura.entidadTitular.TipoPVP
                 cFactura.entidad.PorDescuento = cFactura.entidadTitular.Descuento
+                saldoAnticipo = Math.Round(cFactura.entidadTitular.AnticipoDebe - cFactura.entidadTitular.AnticipoHaber, gNumDecimales)
 
                 Me.LabelIdCliente.Text = cFactura.entidad.IdCliente
                 Me.LabelCliente.Text = cFactura.entidad.Cliente
