@@ -1256,7 +1256,7 @@ Public Class FormDPresupuesto
     ''' Rebuilds every total from the grid. Per line: base = PVP × (1 − dto/100) × qty, then the
     ''' document discount, then tax on the discounted base. Example: PVP 20, 10 %, 5 units → 90;
     ''' document 10 % → 9 off, base 81; 7 % → tax 5,67, subtotal 86,67. IRPF 15 % is taken on the
-    ''' Suma of 90 → 13,50, total 73,17.
+    ''' base of 81 → 12,15, total 74,52.
     ''' </summary>
     Public Function CalcularTotal() As Boolean
 
@@ -1437,9 +1437,9 @@ Public Class FormDPresupuesto
 
             'APLICAR RETENCION IRPF
             If gUsarIRPF And gPorIRPF > 0 Then
-                ' The withholding is taken on sumaTotalBaseImponible, the sum before the document
-                ' discount, and is taken off Total. It is shown as a negative amount.
-                irpf = Math.Round(sumaTotalBaseImponible * gPorIRPF / 100, gNumDecimales)
+                ' The withholding is taken on the bases after the document discount, as on the
+                ' invoice, and is taken off Total. It is shown as a negative amount.
+                irpf = Math.Round(localListaBasesImponibles.Sum(Function(b) b.Base) * gPorIRPF / 100, gNumDecimales)
                 cPresupuesto.entidad.Total -= irpf
                 LabelImporteIRPF.Text = FormatNumber(irpf * -1, gNumDecimales)
             End If
