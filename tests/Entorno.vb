@@ -1,6 +1,7 @@
 ''' <summary>
 ''' What the tests share: a data folder made by scripts/datos on an empty SystemDrive beside the tests, fresh copies
-''' of its databases, and message boxes closed at once, so that a failing test fails instead of waiting.
+''' of its databases, message boxes closed at once, so that a failing test fails instead of waiting, and xdotool for the
+''' programs the tests run as processes.
 ''' </summary>
 Public Module Entorno
     Public ReadOnly Raiz As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
@@ -23,6 +24,31 @@ Public Module Entorno
         File.Copy(carpeta & "Base\" & inicial, archivo)
         Return "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & archivo & ";" & GesFacProMini.ModuleMain.pCredenciales
     End Function
+
+    ''' <summary>xdotool on the runner's X display, for the programs the tests run as processes.</summary>
+    Public Function Xdotool(argumentos As String) As String
+        Using proceso = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim salida = proceso.StandardOutput.ReadToEnd()
+            proceso.WaitForExit()
+            Return salida.Trim()
+        End Using
+    End Function
+
+    ''' <summary>The window (control) whose text fits the pattern, waiting up to 30 s for it; "" if none shows.</summary>
+    Public Function Ventana(patron As String) As String
+        For intento = 1 To 150
+            Dim encontrada = Xdotool("search --name """ & patron & """")
+            If encontrada <> "" Then Return encontrada.Split(ChrW(10))(0)
+            Threading.Thread.Sleep(200)
+        Next
+        Return ""
+    End Function
+
+    Public Sub Pulsar(patron As String)
+        Dim ventanaBoton = Ventana(patron)
+        Assert.NotEqual("", ventanaBoton)
+        Xdotool("mousemove --window " & ventanaBoton & " 10 5 click 1")
+    End Sub
 
     Private ReadOnly cierraMensajes As New Threading.Timer(
         Sub()

@@ -55,30 +55,6 @@ Public Class MiteViaTests
         miteVia = Diagnostics.Process.Start(inicio)
     End Sub
 
-    Private Shared Function Xdotool(argumentos As String) As String
-        Using proceso = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim salida = proceso.StandardOutput.ReadToEnd()
-            proceso.WaitForExit()
-            Return salida.Trim()
-        End Using
-    End Function
-
-    ' The window (control) whose text fits the pattern, waiting up to 30 s for it; "" if none shows.
-    Private Shared Function Ventana(patron As String) As String
-        For intento = 1 To 150
-            Dim encontrada = Xdotool("search --name """ & patron & """")
-            If encontrada <> "" Then Return encontrada.Split(ChrW(10))(0)
-            Threading.Thread.Sleep(200)
-        Next
-        Return ""
-    End Function
-
-    Private Shared Sub Pulsar(patron As String)
-        Dim ventanaBoton = Ventana(patron)
-        Assert.NotEqual("", ventanaBoton)
-        Xdotool("mousemove --window " & ventanaBoton & " 10 5 click 1")
-    End Sub
-
     Private Sub Comprobar()
         Arrancar()
         Pulsar("^Comprobar actuali")
