@@ -9,9 +9,9 @@ Public Class GesFacProMiniInicioTests
     ''' <summary>A data folder (SystemDrive) the standalone start has initialised once, with this CIF typed in.</summary>
     Friend Shared ReadOnly Iniciada As New Lazy(Of String)(Function() Iniciar(Nueva(), "B-12345678"))
 
-    ''' <summary>A new SystemDrive holding a copy of the billing data folder of desde (default: the one scripts/datos made).</summary>
+    ''' <summary>A new SystemDrive, inside the tests' data folder, holding a copy of the billing data folder of desde (default: the one scripts/datos made).</summary>
     Friend Shared Function Nueva(Optional desde As String = Nothing) As String
-        Dim unidad As String = Path.Combine(Path.GetTempPath(), "gesfac-" & Guid.NewGuid.ToString("N"))
+        Dim unidad As String = Path.Combine(Entorno.Unidad, "gesfac-" & Guid.NewGuid.ToString("N"))
         Dim origen As String = Path.Combine(If(desde, Entorno.Unidad), "Lanletec", "CreaGestion")
         For Each carpeta As String In Directory.GetDirectories(origen, "*", SearchOption.AllDirectories).Append(origen)
             Directory.CreateDirectory(carpeta.Replace(origen, Path.Combine(unidad, "Lanletec", "CreaGestion")))
