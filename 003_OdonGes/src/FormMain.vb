@@ -247,8 +247,9 @@ Public Class FormMain
 
                         ' The compactor is started without waiting for it. The End further down
                         ' then ends this process while the compactor is still working, so no step
-                        ' between here and End may open the database again.
-                        System.Diagnostics.Process.Start(rutaCompactador, ordenCompactador)
+                        ' between here and End may open the database again. Mono reads "\" in the
+                        ' arguments as an escape, so the folder is handed on with the system's separator.
+                        System.Diagnostics.Process.Start(rutaCompactador, ordenCompactador.Replace("\", Path.DirectorySeparatorChar))
 
                     End If
 
