@@ -55,7 +55,7 @@ Public Class MiteViaTests
         miteVia = Diagnostics.Process.Start(inicio)
     End Sub
 
-    Private Shared Function Xdotool(argumentos As String) As String
+    Friend Shared Function Xdotool(argumentos As String) As String
         Using proceso = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Dim salida = proceso.StandardOutput.ReadToEnd()
             proceso.WaitForExit()
@@ -64,7 +64,7 @@ Public Class MiteViaTests
     End Function
 
     ' The window (control) whose text fits the pattern, waiting up to 30 s for it; "" if none shows.
-    Private Shared Function Ventana(patron As String) As String
+    Friend Shared Function Ventana(patron As String) As String
         For intento = 1 To 150
             Dim encontrada = Xdotool("search --name """ & patron & """")
             If encontrada <> "" Then Return encontrada.Split(ChrW(10))(0)
@@ -73,7 +73,7 @@ Public Class MiteViaTests
         Return ""
     End Function
 
-    Private Shared Sub Pulsar(patron As String)
+    Friend Shared Sub Pulsar(patron As String)
         Dim ventanaBoton = Ventana(patron)
         Assert.NotEqual("", ventanaBoton)
         Xdotool("mousemove --window " & ventanaBoton & " 10 5 click 1")
