@@ -37,7 +37,7 @@ Public Module Entorno
     ''' <summary>The window (control) whose text fits the pattern, waiting up to 30 s for it; "" if none shows.</summary>
     Public Function Ventana(patron As String) As String
         For intento = 1 To 150
-            Dim encontrada = Xdotool("search --name """ & patron & """")
+            Dim encontrada = Xdotool("search --onlyvisible --name """ & patron & """")
             If encontrada <> "" Then Return encontrada.Split(ChrW(10))(0)
             Threading.Thread.Sleep(200)
         Next

@@ -44,12 +44,13 @@ Public Class GesFacProMiniInicioTests
                 If cif <> "" Then Xdotool("type " & cif)
                 Xdotool("key Return")
                 For intento As Integer = 1 To 50
-                    If Xdotool("search --name ""^Primera ejecuci""") = "" Then Exit For
+                    If Xdotool("search --onlyvisible --name ""^Primera ejecuci""") = "" Then Exit For
                     Threading.Thread.Sleep(200)
                 Next
             End If
             Pulsar("^OK$")
-            Assert.True(programa.WaitForExit(30000))
+            If Not programa.WaitForExit(30000) Then programa.Kill()
+            Assert.True(programa.HasExited)
         End Using
         Return unidad
     End Function

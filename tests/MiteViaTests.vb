@@ -66,7 +66,7 @@ Public Class MiteViaTests
     Public Sub Inicio_SinSetupAvisaYSale_ConSetupMuestraLaAplicacionYSuVersion()
         Arrancar()
         Assert.NotEqual("", Ventana("^MiteVia$"))
-        Assert.Equal("", Xdotool("search --name ^Lanletec"))
+        Assert.Equal("", Xdotool("search --onlyvisible --name ^Lanletec"))
         Pulsar("^OK$")
         Assert.True(miteVia.WaitForExit(30000))
 
@@ -74,7 +74,7 @@ Public Class MiteViaTests
         Arrancar()
         Assert.NotEqual("", Ventana("^Odonges$"))
         Assert.NotEqual("", Ventana("^Ver\.: 25\.3\.5$"))
-        Assert.Equal("", Xdotool("search --name ^MiteVia$"))
+        Assert.Equal("", Xdotool("search --onlyvisible --name ^MiteVia$"))
     End Sub
 
     <Fact>

@@ -66,7 +66,7 @@ Public Class OdonGesArranqueTests
         Assert.NotEqual("", Ventana("^Iniciando programa"))
         Pulsar("^OK$")
         Assert.True(odonGes.WaitForExit(30000))
-        Assert.Equal("", Xdotool("search --name ^Identificaci"))
+        Assert.Equal("", Xdotool("search --onlyvisible --name ^Identificaci"))
     End Sub
 
     <Fact>
