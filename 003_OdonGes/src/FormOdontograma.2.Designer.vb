@@ -1,5 +1,21 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FormOdontograma
     Inherits System.Windows.Forms.Form
+
+    'Form reemplaza a Dispose para limpiar la lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Requerido por el Diseñador de Windows Forms
+    Private components As System.ComponentModel.IContainer
 
     Friend WithEvents PanelTitulo As System.Windows.Forms.Panel
     Friend WithEvents PanelFases As System.Windows.Forms.Panel
@@ -50,4 +66,14 @@ Partial Class FormOdontograma
     Friend WithEvents CheCuad3 As System.Windows.Forms.CheckBox
     Friend WithEvents CheCuad4 As System.Windows.Forms.CheckBox
     Friend WithEvents CheCuad2 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheCuad1 As System.Windows.Forms.CheckBox
+    Friend WithEvents BtnAceptarCuad As System.Windows.Forms.Button
+    Friend WithEvents BtnCancelarCuad As System.Windows.Forms.Button
+    Friend WithEvents PicCuadrantes As System.Windows.Forms.PictureBox
+    Friend WithEvents ButtonBuscarTratamiento As System.Windows.Forms.Button
+    Friend WithEvents ButtonFiltrarPorTratamiento As System.Windows.Forms.Button
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxFiltrarTrata As System.Windows.Forms.TextBox
+    Friend WithEvents CmbPieza As System.Windows.Forms.ComboBox
+    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
 End Class

@@ -410,7 +410,7 @@ Partial Public Class FormOdontograma
     ''' counts 0 to 10 give 11 swaps, and the twelfth tick stops the timer. PresentarAlertas(False)
     ''' then sets the final state without restarting the timer.
     ''' </summary>
-    Private Sub TimerAlertas_Tick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TimerAlertas_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerAlertas.Tick
         If contadorParaAlertas > 10 Then
             TimerAlertas.Enabled = False
             contadorParaAlertas = 0
@@ -453,7 +453,7 @@ Partial Public Class FormOdontograma
         End If
     End Sub
 
-    Private Sub LabelAlertas_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LabelAlertas_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelAlertas.Click
         Cursor = Cursors.WaitCursor
         ' The alerts are re-evaluated only after the alerts form reports a save.
         Dim formPacAlertas As New FormPacienteAlertas With {.pacienteCp = PacienteId, .pacienteNombre = Paciente, .htAlertas = pacienteAlertas, .modo = False}
@@ -465,7 +465,7 @@ Partial Public Class FormOdontograma
         Cursor = Cursors.Default
     End Sub
 
-    Private Sub FormOdontograma_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FormOdontograma_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' This runs once the form is shown, so the label width used here is the one in effect at
         ' that point. The alerts label sits 20 pixels to the right of the patient label.
         Me.LabelAlertas.Left = Me.LabelPaciente.Left + Me.LabelPaciente.Width + 20
