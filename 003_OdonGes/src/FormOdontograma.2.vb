@@ -48,7 +48,7 @@ Partial Public Class FormOdontograma
         ' pRutaImagenesOdontograma & "_corona2.png".
         ruta = pRutaImagenesOdontograma & "_" & queImagen & fase & ".png"
         Try
-            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta))
+            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta.Replace("\", IO.Path.DirectorySeparatorChar)))
         Catch ex As Exception
             ' Inside a Catch block Err holds the caught exception, so the log gets the patient id
             ' and its message. The tooth is then left as it was.
@@ -85,7 +85,7 @@ Partial Public Class FormOdontograma
         End Select
         ' A missing file is logged with the patient id, and the tooth is left unchanged.
         If IO.File.Exists(ruta) Then
-            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta))
+            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta.Replace("\", IO.Path.DirectorySeparatorChar)))
         Else
             SalvarError(PacienteId.ToString & ": " & Err.Description)
             Exit Sub
@@ -154,7 +154,7 @@ Partial Public Class FormOdontograma
         End Select
         'pruebo cargar la imagen para la fase actual
         Try
-            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta))
+            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta.Replace("\", IO.Path.DirectorySeparatorChar)))
             If EsPiezaSuperior(NumPieza) Then
                 bm.RotateFlip(RotateFlipType.Rotate180FlipNone)
                 ' Both jaws draw at (3, 1). Upper teeth differ only by the 180° turn.
@@ -185,7 +185,7 @@ Partial Public Class FormOdontograma
             Case Else : Exit Sub
         End Select
         Try
-            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta))
+            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta.Replace("\", IO.Path.DirectorySeparatorChar)))
             If EsPiezaSuperior(NumPieza) Then
                 ' Pulpotomy and sealing put the image 43 px from the bottom on upper teeth and 43
                 ' px from the top on lower ones. With a 300 px box and a 50 px image, the upper y
@@ -209,7 +209,7 @@ Partial Public Class FormOdontograma
         Dim ruta As String = pRutaImagenesOdontograma & "_decoloracion.png"
 
         Try
-            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta))
+            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta.Replace("\", IO.Path.DirectorySeparatorChar)))
             If EsPiezaSuperior(NumPieza) Then
                 ' Discoloration sits 120 px from the top on upper teeth and 120 px from the bottom
                 ' on lower ones, the reverse edge order to pulpotomy and sealing. One image serves
@@ -241,7 +241,7 @@ Partial Public Class FormOdontograma
         End Select
 
         Try
-            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta))
+            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta.Replace("\", IO.Path.DirectorySeparatorChar)))
             If EsPiezaSuperior(NumPieza) Then
                 ' The image is centred horizontally with CInt, which rounds halves to even. A 167
                 ' px box and a 60 px image give 53.5, drawn at x = 54. An image wider than the box
@@ -276,7 +276,7 @@ Partial Public Class FormOdontograma
         End Select
 
         Try
-            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta))
+            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta.Replace("\", IO.Path.DirectorySeparatorChar)))
             If EsPiezaSuperior(NumPieza) Then
                 pG.DrawImage(bm, CInt((PicD3X.Width - bm.Width) / 2), 25)
             Else
@@ -305,7 +305,7 @@ Partial Public Class FormOdontograma
             Case Else : Exit Sub
         End Select
         Try
-            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta))
+            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta.Replace("\", IO.Path.DirectorySeparatorChar)))
             If EsPiezaSuperior(NumPieza) Then
                 pG.DrawImage(bm, 112, 2)
             Else
@@ -335,7 +335,7 @@ Partial Public Class FormOdontograma
         End Select
 
         Try
-            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta))
+            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta.Replace("\", IO.Path.DirectorySeparatorChar)))
             If EsPiezaSuperior(NumPieza) Then
                 pG.DrawImage(bm, 54, 2)
             Else
@@ -365,7 +365,7 @@ Partial Public Class FormOdontograma
         End Select
 
         Try
-            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta))
+            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta.Replace("\", IO.Path.DirectorySeparatorChar)))
             If EsPiezaSuperior(NumPieza) Then
                 pG.DrawImage(bm, 0, 150)
             Else
@@ -396,7 +396,7 @@ Partial Public Class FormOdontograma
         End Select
 
         Try
-            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta))
+            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta.Replace("\", IO.Path.DirectorySeparatorChar)))
             If EsPiezaSuperior(NumPieza) Then
                 pG.DrawImage(bm, 2, 2)
             Else
@@ -425,7 +425,7 @@ Partial Public Class FormOdontograma
             Case Else : Exit Sub
         End Select
         Try
-            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta))
+            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta.Replace("\", IO.Path.DirectorySeparatorChar)))
             If EsPiezaSuperior(NumPieza) Then
                 pG.DrawImage(bm, 49, PicD3X.Height - 43 - bm.Height)
             Else
@@ -608,7 +608,7 @@ Partial Public Class FormOdontograma
                 Exit Sub
         End Select
         Try
-            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta))
+            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta.Replace("\", IO.Path.DirectorySeparatorChar)))
         Catch ex As Exception
             SalvarError(PacienteId.ToString & ": " & Err.Description)
             Exit Sub
@@ -733,7 +733,7 @@ Partial Public Class FormOdontograma
         End Select
 
         Try
-            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta))
+            bm = New Bitmap(System.Drawing.Bitmap.FromFile(ruta.Replace("\", IO.Path.DirectorySeparatorChar)))
         Catch ex As Exception
             SalvarError(PacienteId.ToString & ": " & Err.Description)
             Exit Sub

@@ -259,7 +259,7 @@ Partial Public Class FormOdontograma
                 Exit Sub
         End Select
         Try
-            impl = New Bitmap(Image.FromFile(rutaImagen))
+            impl = New Bitmap(Image.FromFile(rutaImagen.Replace("\", IO.Path.DirectorySeparatorChar)))
         Catch ex As Exception
             ' A missing or unreadable image is logged with the patient id, and nothing is drawn
             ' for this treatment.
@@ -294,7 +294,7 @@ Partial Public Class FormOdontograma
         End Select
 
         Try
-            per = New Bitmap(Image.FromFile(rutaImagen))
+            per = New Bitmap(Image.FromFile(rutaImagen.Replace("\", IO.Path.DirectorySeparatorChar)))
         Catch ex As Exception
             SalvarError(PacienteId.ToString & ": " & Err.Description)
             Exit Sub
@@ -322,7 +322,7 @@ Partial Public Class FormOdontograma
         End Select
 
         Try
-            per = New Bitmap(Image.FromFile(rutaImagen))
+            per = New Bitmap(Image.FromFile(rutaImagen.Replace("\", IO.Path.DirectorySeparatorChar)))
         Catch ex As Exception
             SalvarError(PacienteId.ToString & ": " & Err.Description)
             Exit Sub
@@ -350,7 +350,7 @@ Partial Public Class FormOdontograma
         ' The crown image is checked for existence before loading. A missing file is logged and
         ' the crown is skipped, while a file that exists but fails to load is not caught here.
         If IO.File.Exists(rutaImagen) Then
-            coro = New Bitmap(Image.FromFile(rutaImagen))
+            coro = New Bitmap(Image.FromFile(rutaImagen.Replace("\", IO.Path.DirectorySeparatorChar)))
         Else
             SalvarError(PacienteId.ToString & ": " & Err.Description)
             Exit Sub
@@ -379,7 +379,7 @@ Partial Public Class FormOdontograma
         End Select
 
         Try
-            coro = New Bitmap(Image.FromFile(rutaImagen))
+            coro = New Bitmap(Image.FromFile(rutaImagen.Replace("\", IO.Path.DirectorySeparatorChar)))
         Catch ex As Exception
             SalvarError(PacienteId.ToString & ": " & Err.Description)
             Exit Sub
