@@ -36,6 +36,7 @@ INSERT INTO O_TRATAMIENTOS_GRUPOS (C_grupo, Grupo, ColorGrupo) VALUES
 INSERT INTO O_TRATAMIENTOS_SUBGRUPOS (C_SubGrupo, SubGrupo, C_Grupo, Importe, PC, C_imagen, Ambito) VALUES
   ('0101', 'LIMPIEZA COMPLETA', '01', 40, 5, 'limpieza.png', 'BOCA'),
   ('0102', 'SELLADO DE FISURAS', '01', 25, 3, 'sellado.png', 'PIEZA'),
+  ('0103', 'RASPADO POR CUADRANTE', '01', 30, 4, NULL, 'CUAD'),
   ('0201', 'CARIES', '02', 0, 0, 'caries.png', 'ZONA'),
   ('0202', 'EMPASTE', '02', 50, 8, 'empaste.png', 'ZONA'),
   ('0301', 'ENDODONCIA', '03', 180, 20, 'endodoncia.png', '1 RAIZ'),
