@@ -113,7 +113,7 @@ Partial Public Class FormOdontograma
                 DibujarTratamientoPieza(CInt(Mid(diente.Name, 10)), True)
             Next
         Next
-        ' Docked left, the last label added stands first: newest last, they read in date order.
+        ' Docked left, the last label added stands leftmost: added newest first, they read oldest to newest.
         panBoca.Controls.Clear()
         For Each fila As DataRow In historico.Select("Pieza < 11", "Fecha DESC, Id_tratamiento DESC")
             panBoca.Controls.Add(New Label With {.AutoSize = True, .Dock = DockStyle.Left, .ForeColor = Color.White,
