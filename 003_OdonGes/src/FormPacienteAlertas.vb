@@ -73,9 +73,9 @@ Public Class FormPacienteAlertas
 
             ' ya que en los datos personales han tenido que cambiar el color
             For Each frm As Form In My.Forms.FormMain.MdiChildren
-                ' The patient window is matched by name, e.g. cp 57 gives "FormPaciente57". It is
+                ' The patient window is matched by name, e.g. cp 57 gives "Paciente57". It is
                 ' refreshed with the box text whether the save ran, failed or was declined.
-                If frm.Name = "FormPaciente" & pacienteCp Then
+                If frm.Name = "Paciente" & pacienteCp Then
                     Dim form1 As New FormPaciente
                     CType(frm, FormPaciente).ActualizaAlerta1(TextBoxAlerta1.Text)
                 End If
