@@ -77,7 +77,6 @@ CREATE TABLE IMAGENES (Id_Imagen INTEGER PRIMARY KEY AUTOINCREMENT, Cp INT DEFAU
   Observaciones TEXT COLLATE NOCASE DEFAULT '', TABLA VARCHAR(50) COLLATE NOCASE DEFAULT '', Fecha DATETIME, EspecialidadId INT DEFAULT 0);
 
 -- Access saved queries, written anew from what the code reads from them.
-CREATE VIEW Paciente AS SELECT * FROM PACIENTES;
 CREATE VIEW V_AGENDA_IMPRIMIR AS SELECT A.Id, A.Fecha, A.HoraI, A.HoraF, A.Paciente, A.PacienteId, A.Motivo, A.MotivoId, A.TitularId,
   A.Telefono, A.Movil, A.Notas, A.EstadoId, P.cp, P.HC, U.NombreCorto
   FROM AGENDA_CITACION A LEFT JOIN PACIENTES P ON P.cp = A.PacienteId LEFT JOIN Usuarios U ON U.Id = A.TitularId;

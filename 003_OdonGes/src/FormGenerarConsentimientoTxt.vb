@@ -64,13 +64,15 @@ Public Class FormGenerarConsentimientoTxt
         Next
 
         LabelPaciente.Text = pacienteNombre
+        'Médico del paciente que pasa la ficha, con el nombre que da el seleccionador
+        If medicoId > 0 Then LabelMedico.Text = CStr(DScomun.Tables("USUARIOS").Rows.Find(medicoId)("Nombre"))
     End Sub
 
     Private Sub BuscarPaciente(Optional queBuscar As String = "PACIENTE")
         Cursor = Cursors.WaitCursor
 
         Dim rowPaciente As DataRow = Nothing
-        claseBD.comandoSql = "SELECT NIF,Nombre,Apellidos,FechaN,Sexo FROM Paciente WHERE cp=@p1"
+        claseBD.comandoSql = "SELECT NIF,Nombre,Apellidos,FechaN,Sexo FROM PACIENTES WHERE cp=@p1"
         claseBD.listaParametros = New Dictionary(Of String, Object)
         ' "TUTOR" looks up tutorId and fills the guardian fields; any other value looks up
         ' pacienteId and only refreshes the patient label.
@@ -434,7 +436,13 @@ Public Class FormGenerarConsentimientoTxt
 
         ' The document must be closed before it is opened below, so the file is complete on disk.
         pdfDoc.Close()
-        Process.Start(carpetaDatos & "Consentimientos\" & pdfFicheroSalida)
+        Try
+            Process.Start(carpetaDatos & "Consentimientos\" & pdfFicheroSalida)
+        Catch ex As Exception
+            'Sin programa para abrir PDF: el documento queda en la carpeta
+            MsgBox("No se ha podido abrir el documento " & carpetaDatos & "Consentimientos\" & pdfFicheroSalida, vbOKOnly + vbExclamation)
+            SalvarError("FormGenerarConsentimientoTxt :: ButtonGenerar" & vbNewLine & ex.Message)
+        End Try
 
         Me.Close()
 
