@@ -222,7 +222,7 @@ Public Class FormImagenes
             End If
             PicImagen.Visible = True
             'Leer las Props Intrínsecas de la foto incrustadas:
-            Dim imagen2 As New Bitmap(ruta)
+            Dim imagen2 As New Bitmap(ruta.Replace("\", IO.Path.DirectorySeparatorChar))
             Dim fechaFoto As String = Image_GetImageDescription(imagen2, &H9003)
             If fechaFoto.Length > 10 Then
                 Dim fechaFoto2 As String = Mid(fechaFoto, 9, 2) & "/" & Mid(fechaFoto, 6, 2) & "/" & Mid(fechaFoto, 1, 4)
@@ -753,7 +753,7 @@ Public Class FormImagenes
                             If con.Name = "fotoMini_" & i Then
                                 Dim picResultante As PictureBox = con
                                 Try
-                                    picResultante.Image.Save(RutaImagenes & fichAbsolThumb, System.Drawing.Imaging.ImageFormat.Jpeg)
+                                    picResultante.Image.Save((RutaImagenes & fichAbsolThumb).Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
                                 Catch ex As Exception
                                     MsgBox("Error al copiar la imagen " & NomArchSinExt & " en " & RutaImagenes)
                                 End Try
@@ -763,7 +763,7 @@ Public Class FormImagenes
                             ' Written as JPEG whatever the original extension, with the caption
                             ' drawn at full resolution, so the caption's share of the picture
                             ' shrinks as resolution grows.
-                            imagen.Save(RutaImagenes & fichAbsol, System.Drawing.Imaging.ImageFormat.Jpeg)
+                            imagen.Save((RutaImagenes & fichAbsol).Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
                         Catch ex As Exception
                             MsgBox("Error al copiar la imagen " & NomArchSinExt & " en " & RutaImagenes)
                         End Try
