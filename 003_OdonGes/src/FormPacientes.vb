@@ -337,9 +337,9 @@ Public Class FormPacientes
             End If
         End Using
 
-        ' Formatting runs once, on the first load, and needs every column named in FormateaGrid to
-        ' exist in the grid.
-        If Not gridFormateada Then FormateaGrid()
+        ' Each new table makes the grid build its columns again, so they are formatted after every
+        ' load; every column named in FormateaGrid must exist in the grid.
+        FormateaGrid()
 
     End Function
 
