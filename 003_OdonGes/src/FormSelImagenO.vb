@@ -40,15 +40,15 @@ Public Class FormSelImagenO
         Dim NomArc As String = ""
         Arc = IO.Directory.GetFiles(pRutaImagenesOdontograma) 'Importamos todos los archivos que estan ahi
         For t = 0 To Arc.Length - 1
-            ' The folder text is cut from the full path to leave the file name.
-            NomArc = Arc(t).Replace(pRutaImagenesOdontograma, "")
+            ' The file name alone (Mono joins the folder and the name with its own separator).
+            NomArc = IO.Path.GetFileName(Arc(t))
             If UCase(IO.Path.GetExtension(NomArc)) = ".PNG" Then 'Solo trabajamos con imágenes PNG
                 If Mid(NomArc, 1, 1) <> "_" Then 'Excluimos los archivos temporales que comienzan con "_"
                     Dim NPF As New PictureBox     'Creamos una PictureBox Nueva
                     NPF.Width = 83 'Ancho deseado
                     NPF.Height = 165 'Alto deseado
                     NPF.SizeMode = PictureBoxSizeMode.StretchImage 'Que se ajuste
-                    NPF.Image = Image.FromFile(Arc(t)) 'Image
+                    NPF.Image = Image.FromFile(Arc(t).Replace("\", IO.Path.DirectorySeparatorChar)) 'Image
                     ' The upper-cased name is both the match key for the preselected image and the
                     ' value returned on click, so the returned name is always upper case.
                     NPF.Tag = NomArc.ToUpper
