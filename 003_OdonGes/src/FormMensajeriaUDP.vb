@@ -131,7 +131,8 @@ Public Class FormMensajeriaUDP
         If Not String.IsNullOrEmpty(respVertical) Then
             IpTodos = respVertical
         Else
-            Dim miArray() As String = puestoIp.Split(".")
+            ' puestoIp is known only once the Puesto label was clicked; ObtenerIP gives what that click gets.
+            Dim miArray() As String = ObtenerIP().Split(".")
             Dim Ip As String = String.Format("{0}.{1}.{2}.{3}", miArray(0), miArray(1), miArray(2), "255")
 
             pConfiguracion("IP MENSAJERIA TODOS", "APLICACION", "TEXT", False) = Ip
@@ -253,9 +254,11 @@ Public Class FormMensajeriaUDP
     End Sub
 
     Private Sub EnviarMensaje(mensaje As String)
-        Dim despachoUDP As New IPEndPoint(IPAddress.Broadcast, puerto)
+        ' To the setting IP MENSAJERIA TODOS (Load): by default the broadcast address of this station's network.
+        Dim despachoUDP As New IPEndPoint(IPAddress.Parse(IpTodos), puerto)
         Dim despachoBYTE() As Byte = Encoding.UTF8.GetBytes(mensaje)
 
+        emisor.EnableBroadcast = True
         emisor.Connect(despachoUDP)
         emisor.Send(despachoBYTE, despachoBYTE.Length)
 
