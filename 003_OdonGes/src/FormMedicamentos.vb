@@ -260,11 +260,13 @@ Public Class FormMedicamentos
             EditarMedicamento()
         End If
     End Sub
-    Private Sub Dgv_RowHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles Dgv.RowHeaderMouseClick
+    Private Sub Dgv_MouseClick(sender As Object, e As MouseEventArgs) Handles Dgv.MouseClick
+        ' The row header is found by HitTest, as Mono's grid raises no RowHeaderMouseClick.
+        Dim zona As DataGridView.HitTestInfo = Dgv.HitTest(e.X, e.Y)
         'comprobamos que solo pinchen en las filas //No en la cabecera  y que estemos en modo captura
-        If e.RowIndex > -1 Then
+        If zona.Type = DataGridViewHitTestType.RowHeader Then
             If Me.modoCaptura Then
-                SeleccionarFila(e.RowIndex)
+                SeleccionarFila(zona.RowIndex)
             End If
         End If
     End Sub
