@@ -16,9 +16,10 @@ INSERT INTO CONFI_VERTICAL (GRUPO, CLAVE, VALOR1, TIPO) VALUES
   ('DATOS EMPRESA', 'TELEFONO', '928000000', 'TEXT'),
   ('DATOS EMPRESA', 'CORREO ELECTRONICO', 'demo@correo.example', 'TEXT');
 
+-- The doctor keeps Recetator in the program: the demo button copies RecetatorUSB\Base to RecetatorUSB\1\, his folder.
 UPDATE Usuarios SET Nombre = 'DOCTOR DEMO', NombreCorto = 'DR. DEMO', Iniciales = 'DD', Clave = 'demo', EjecutarPrograma = 1,
   EsMedico = 1, NumColegiado = '35000000', EsAdministrador = 1, TieneAgenda = 1, Genero = 1, Activo = 1, AccesoFotos = 1,
-  Recetator = 1, AccesoOdontograma = 1 WHERE Id = 1;
+  Recetator = 1, RecetatorEnPrograma = 1, AccesoOdontograma = 1 WHERE Id = 1;
 UPDATE Usuarios SET Nombre = 'RECEPCION DEMO', NombreCorto = 'RECEPCION', Iniciales = 'RD', Clave = 'demo', EjecutarPrograma = 1,
   Activo = 1 WHERE Id = 4;
 

@@ -235,8 +235,8 @@ FinObtencionRutas:
         Try
             If Not String.IsNullOrEmpty(rutaRecetator) Then
                 ' Spaces become "#" so that /rutadatos stays one token on the unquoted command
-                ' line.
-                rutaRecetator = rutaRecetator.Replace(" ", "#")
+                ' line; under Mono "\" becomes "/", as Mono's command line takes "\" as an escape.
+                rutaRecetator = rutaRecetator.Replace(" ", "#").Replace("\", IO.Path.DirectorySeparatorChar)
                 ' The executable always starts from carpetaLocal. rutaRecetator is passed only as
                 ' the data path.
                 Process.Start(carpetaLocal & "RecetatorUSB\RecetatorUSB.exe", String.Format("/rutadatos={0} /titularid={1}", rutaRecetator, UsuarioApp.Id.ToString))
@@ -294,7 +294,7 @@ FinObtencionRutas:
         Try
             ' This rewrites the field itself. Repeating it is harmless because no spaces remain
             ' after the first call.
-            rutaRecetator = rutaRecetator.Replace(" ", "#")
+            rutaRecetator = rutaRecetator.Replace(" ", "#").Replace("\", IO.Path.DirectorySeparatorChar)
             Process.Start(carpetaLocal & "RecetatorUSB\RecetatorUSB.exe", String.Format("/rutadatos={0} /titularid={1}", rutaRecetator, UsuarioApp.Id.ToString))
         Catch ex As Exception
             MsgBox(ex.Message & vbNewLine & "Ruta ejecutable: " & rutaRecetator & " :: " & vbNewLine & "Ruta Recetator titular: " & rutaRecetatorTitular)
