@@ -373,6 +373,8 @@ Partial Class FormMain
         Me.TstBuscar.Font = New System.Drawing.Font("Segoe UI", 9.0!)
         Me.TstBuscar.Name = "TstBuscar"
         Me.TstBuscar.Size = New System.Drawing.Size(150, 25)
+        ' Mono lays a hosted box out at its preferred width, which is 0 for an empty TextBox.
+        Me.TstBuscar.TextBox.MinimumSize = Me.TstBuscar.Size
         '
         'TsbBuscar
         '
