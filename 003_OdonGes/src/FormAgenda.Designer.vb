@@ -56,7 +56,7 @@ Partial Class FormAgenda
         Me.PanelUp.Dock = System.Windows.Forms.DockStyle.Top
         Me.PanelUp.Location = New System.Drawing.Point(0, 0)
         Me.PanelUp.Name = "PanelUp"
-        Me.PanelUp.Size = New System.Drawing.Size(1000, 64)
+        Me.PanelUp.Size = New System.Drawing.Size(940, 64)
         Me.PanelUp.TabIndex = 0
         '
         'ButtonAnterior
@@ -137,7 +137,7 @@ Partial Class FormAgenda
         Me.ButtonBloquear.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.ButtonBloquear.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.ButtonBloquear.Image = My.Resources.Resources.candado_abierto
-        Me.ButtonBloquear.Location = New System.Drawing.Point(656, 8)
+        Me.ButtonBloquear.Location = New System.Drawing.Point(596, 8)
         Me.ButtonBloquear.Name = "ButtonBloquear"
         Me.ButtonBloquear.Size = New System.Drawing.Size(72, 50)
         Me.ButtonBloquear.TabIndex = 7
@@ -150,7 +150,7 @@ Partial Class FormAgenda
         '
         Me.LabelNotas.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.LabelNotas.AutoSize = True
-        Me.LabelNotas.Location = New System.Drawing.Point(734, 4)
+        Me.LabelNotas.Location = New System.Drawing.Point(674, 4)
         Me.LabelNotas.Name = "LabelNotas"
         Me.LabelNotas.Size = New System.Drawing.Size(73, 13)
         Me.LabelNotas.TabIndex = 8
@@ -159,7 +159,7 @@ Partial Class FormAgenda
         'TextBoxNotas
         '
         Me.TextBoxNotas.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBoxNotas.Location = New System.Drawing.Point(734, 20)
+        Me.TextBoxNotas.Location = New System.Drawing.Point(674, 20)
         Me.TextBoxNotas.Multiline = True
         Me.TextBoxNotas.Name = "TextBoxNotas"
         Me.TextBoxNotas.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
@@ -179,7 +179,7 @@ Partial Class FormAgenda
         Me.Dgv.ReadOnly = True
         Me.Dgv.RowHeadersVisible = False
         Me.Dgv.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
-        Me.Dgv.Size = New System.Drawing.Size(1000, 516)
+        Me.Dgv.Size = New System.Drawing.Size(940, 516)
         Me.Dgv.TabIndex = 10
         '
         'Panel1Down
@@ -188,7 +188,7 @@ Partial Class FormAgenda
         Me.Panel1Down.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.Panel1Down.Location = New System.Drawing.Point(0, 580)
         Me.Panel1Down.Name = "Panel1Down"
-        Me.Panel1Down.Size = New System.Drawing.Size(1000, 20)
+        Me.Panel1Down.Size = New System.Drawing.Size(940, 20)
         Me.Panel1Down.TabIndex = 11
         '
         'LabelMensajin
@@ -198,7 +198,7 @@ Partial Class FormAgenda
         Me.LabelMensajin.ForeColor = System.Drawing.Color.Red
         Me.LabelMensajin.Location = New System.Drawing.Point(0, 0)
         Me.LabelMensajin.Name = "LabelMensajin"
-        Me.LabelMensajin.Size = New System.Drawing.Size(1000, 20)
+        Me.LabelMensajin.Size = New System.Drawing.Size(940, 20)
         Me.LabelMensajin.TabIndex = 0
         Me.LabelMensajin.Text = "MENSAJIN"
         Me.LabelMensajin.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -212,7 +212,7 @@ Partial Class FormAgenda
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(1000, 600)
+        Me.ClientSize = New System.Drawing.Size(940, 600)
         Me.Controls.Add(Me.Dgv)
         Me.Controls.Add(Me.Panel1Down)
         Me.Controls.Add(Me.PanelUp)
