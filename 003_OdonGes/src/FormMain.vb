@@ -385,7 +385,9 @@ Public Class FormMain
 
         'Botón sincronización de usuarios con creagestión
         MenuSincronizarUsuarios.Text = String.Format("Sincronizar usuarios con {0}", nombreAppFacturacion)
-        If facturacionPresente = True Then
+        ' Shown once billing's start-up has read its setup file, also when it stopped because the billing database has
+        ' no user yet: the users this menu copies are what it needs.
+        If GesFacProMini.ModuleMain.ccMain <> "" Then
             MenuSincronizarUsuarios.Visible = True
         Else
             MenuSincronizarUsuarios.Visible = False
