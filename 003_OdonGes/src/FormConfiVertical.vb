@@ -243,8 +243,11 @@ Public Class FormConfiVertical
                 If Not pConfiguracion.CargarVertical() Then
                     End
                 End If
-                ' Global variables are refreshed only after a successful save.
+                ' Global variables are refreshed only after a successful save. Billing keeps the state start-up gave it
+                ' (a change of CREAGESTION takes effect on the next start), as only start-up initialises it.
+                Dim facturacionIniciada As Boolean = facturacionPresente
                 InicializarVariablesGlobales()
+                facturacionPresente = facturacionIniciada
             End If
 
             PararMensajin()
