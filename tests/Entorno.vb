@@ -50,10 +50,14 @@ Public Module Entorno
         Xdotool("mousemove --window " & ventanaBoton & " 10 5 click 1")
     End Sub
 
+    ''' <summary>The answer the message boxes get: None closes them; a test that must answer Yes sets it and puts it back.</summary>
+    Public Respuesta As Windows.Forms.DialogResult = Windows.Forms.DialogResult.None
+
     Private ReadOnly cierraMensajes As New Threading.Timer(
         Sub()
             For Each ventana As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
-                If ventana.IsHandleCreated AndAlso ventana.GetType.Name = "MessageBoxForm" Then ventana.BeginInvoke(New Action(AddressOf ventana.Close))
+                If ventana.IsHandleCreated AndAlso ventana.GetType.Name = "MessageBoxForm" Then ventana.BeginInvoke(
+                    New Action(Sub() If Respuesta = Windows.Forms.DialogResult.None Then ventana.Close() Else ventana.DialogResult = Respuesta))
             Next
         End Sub, Nothing, 500, 500)
 End Module
