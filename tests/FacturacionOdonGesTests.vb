@@ -60,13 +60,19 @@ Public Class FacturacionOdonGesTests
         Assert.Equal("OK", GesFacProMini.ModuleMain.InicializarGesFacProMini())
     End Sub
 
-    <Fact>
-    Public Sub ElCatalogoDeTratamientos_SeExportaAlAlmacenDeFacturacion()
+    ''' <summary>Ficheros › Tratamientos, the export button, confirmed.</summary>
+    Private Shared Sub ExportarCatalogo()
         Respuesta = DialogResult.Yes
         Using plantillas As New FormPlantillasTratamientos
             plantillas.Show()
             plantillas.BtnExportarCG.PerformClick()
         End Using
+        Respuesta = DialogResult.None
+    End Sub
+
+    <Fact>
+    Public Sub ElCatalogoDeTratamientos_SeExportaAlAlmacenDeFacturacion()
+        ExportarCatalogo()
         Assert.Equal(Valor("SELECT COUNT(*) FROM O_TRATAMIENTOS_SUBGRUPOS"), Facturacion("SELECT COUNT(*) FROM ALMACEN A JOIN FAMILIAS F ON F.Id = A.IdFamilia WHERE F.Descripcion=@v0", "ODONGES"))
         Assert.Equal(50.0, CDbl(Facturacion("SELECT PVP1 FROM ALMACEN WHERE Codigo=@v0", "0202")))
     End Sub
@@ -94,13 +100,7 @@ Public Class FacturacionOdonGesTests
     Public Sub LaFacturaDelOdontograma_QuedaApuntadaEnSusTratamientos()
         Assert.True(GesFacProMini.ModuleMain.ActualizarUsuario(New GesFacProMini.ClassEntidadUsuario With {.Id = 1, .Nombre = "DR. DEMO", .Clave = "demo", .Acceso = True, .Activo = True}))
         Assert.Equal("OK", GesFacProMini.ModuleMain.InicializarGesFacProMini())
-        Dim catalogo As New DataTable
-        For Each columna As String In {"C_SubGrupo", "SubGrupo", "Importe", "PC"}
-            catalogo.Columns.Add(columna)
-        Next
-        catalogo.Rows.Add("0101", "LIMPIEZA COMPLETA", 40, 5)
-        catalogo.Rows.Add("0202", "EMPASTE", 50, 8)
-        Assert.True(New GesFacProMini.ClassAlmacen().ActualizaAlmacenDesdeTratamientos(catalogo))
+        ExportarCatalogo()
         Dim cliente As New GesFacProMini.ClassClientes
         cliente.entidad.NombreRazon = "FERNANDEZ MEJIAS LUISA"
         Assert.True(cliente.InsertarCliente())
