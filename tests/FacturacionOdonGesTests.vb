@@ -128,6 +128,9 @@ Public Class FacturacionOdonGesTests
                 End Sub
             grabarYCerrar.Start()
             odonto.BtnFacturar.PerformClick()
+            ' The invoiced rows show their invoice in the grid
+            Assert.True(odonto.DGV.Columns("Id_documento").Visible)
+            Assert.Equal(2, odonto.DGV.Rows.Cast(Of DataGridViewRow).Count(Function(f) CInt(f.Cells("Id_documento").Value) > 0))
         End Using
         Dim idFactura As Object = Facturacion("SELECT Id FROM D_FACTURAS WHERE IdCliente=@v0", cliente.entidad.Id)
         Assert.NotNull(idFactura)

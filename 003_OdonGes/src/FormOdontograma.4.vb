@@ -144,13 +144,13 @@ Partial Public Class FormOdontograma
     End Sub
 
     ''' <summary>
-    ''' Shows the rows in the grid: the ticks, date, treatment, tooth, phase (in its colour) and notes; the headers are
-    ''' the ones BtnImprimir prints.
+    ''' Shows the rows in the grid: the ticks, the invoice a row went into, date, treatment, tooth, phase (in its colour)
+    ''' and notes; the headers are the ones BtnImprimir prints.
     ''' </summary>
     Private Sub LLenarDGV()
-        Dim columnas() As String = {"pre", "fac", "Fecha", "SubGrupo", "Pieza", "Fase", "Observaciones"}
-        Dim titulos() As String = {"PRE", "FAC", "FECHA", "TRATAMIENTO", "P", "F", "OBSERVACIONES"}
-        Dim anchos() As Integer = {30, 30, 80, 110, 30, 25, 150}
+        Dim columnas() As String = {"pre", "fac", "Id_documento", "Fecha", "SubGrupo", "Pieza", "Fase", "Observaciones"}
+        Dim titulos() As String = {"PRE", "FAC", "DOC", "FECHA", "TRATAMIENTO", "P", "F", "OBSERVACIONES"}
+        Dim anchos() As Integer = {30, 30, 35, 80, 110, 30, 25, 150}
         DGV.DataSource = vistaDGV
         For Each columna As DataGridViewColumn In DGV.Columns
             Dim i As Integer = Array.IndexOf(columnas, columna.Name)
