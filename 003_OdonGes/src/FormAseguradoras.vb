@@ -87,6 +87,8 @@ Public Class FormAseguradoras
     Private Sub SalvarDatos()
         Dim dtCambios As New DataTable
 
+        ' Mono leaves the row being edited in the grid outside the table until it is ended
+        Dgv.EndEdit() : Me.BindingContext(Dgv.DataSource).EndCurrentEdit()
         ' GetChanges returns Nothing when the table has no pending changes, hence the check below.
         dtCambios = DScomun.Tables(tabla).GetChanges
         If dtCambios IsNot Nothing AndAlso dtCambios.Rows.Count > 0 Then

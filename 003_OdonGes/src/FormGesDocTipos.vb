@@ -101,6 +101,8 @@ Public Class FormGesDocTipos
     Private Sub SalvarDatos()
         'Guardamos los cambios realizados en el DataTable
         Dim dtaCambios As New Data.DataTable
+        ' Mono leaves the row being edited in the grid outside the table until it is ended
+        Dgv.EndEdit() : Me.BindingContext(Dgv.DataSource).EndCurrentEdit()
         ' GetChanges returns Nothing when there are no pending changes, hence the check below.
         dtaCambios = DScomun.Tables(tabla).GetChanges()
         If (Not dtaCambios Is Nothing) AndAlso dtaCambios.Rows.Count > 0 Then
