@@ -442,7 +442,7 @@ Public Class FormPlantillasTratamientos
             ' Cargamos la imagen
             If Not String.IsNullOrEmpty(DGVsubGrupos.CurrentRow.Cells("c_imagen").Value.ToString) Then
                 Try
-                    PicImagen.Image = Image.FromFile(pRutaImagenesOdontograma & DGVsubGrupos.CurrentRow.Cells("c_imagen").Value.ToString)
+                    PicImagen.Image = Image.FromFile((pRutaImagenesOdontograma & DGVsubGrupos.CurrentRow.Cells("c_imagen").Value.ToString.ToLower).Replace("\", IO.Path.DirectorySeparatorChar))
                     ToolTip1.SetToolTip(PicImagen, DGVsubGrupos.CurrentRow.Cells("c_imagen").Value.ToString)
                 Catch ex As Exception
                     PicImagen.Image = Nothing
@@ -706,6 +706,7 @@ Public Class FormPlantillasTratamientos
         DGVgrupos.DataSource = claseBD.dsBD.Tables("O_TRATAMIENTOS_GRUPOS")
         If claseBD.dsBD.Tables("O_TRATAMIENTOS_GRUPOS").Rows.Count > 0 Then
             ' The first group is selected again after closing, not the one that was edited.
+            DGVgrupos.CurrentCell = DGVgrupos.Rows(0).Cells("C_grupo")
             DGVgrupos.Rows(0).Selected = True
             FiltrarSubgrupos(DGVgrupos.Rows(0).Cells("C_grupo").Value.ToString)
         End If
@@ -782,7 +783,7 @@ Public Class FormPlantillasTratamientos
             TextBoxTratamientoCodigo.BackColor = Color.LightGray
             Try
                 If Not String.IsNullOrEmpty(pRutaImagenesOdontograma) And Not String.IsNullOrEmpty(LabelTratamientoImagen.Text) Then
-                    PictureBoxTratamientoImagen.Image = Image.FromFile(pRutaImagenesOdontograma & LabelTratamientoImagen.Text)
+                    PictureBoxTratamientoImagen.Image = Image.FromFile((pRutaImagenesOdontograma & LabelTratamientoImagen.Text.ToLower).Replace("\", IO.Path.DirectorySeparatorChar))
                 Else
                     PictureBoxTratamientoImagen.Image = Nothing
                 End If
@@ -932,7 +933,7 @@ Public Class FormPlantillasTratamientos
             ' Shows the picture of the treatment just accepted, falling back to the green tile
             ' when it cannot be loaded.
             If Not String.IsNullOrEmpty(pRutaImagenesOdontograma) And Not String.IsNullOrEmpty(LabelTratamientoImagen.Text) Then
-                PicImagen.Image = Image.FromFile(pRutaImagenesOdontograma & LabelTratamientoImagen.Text)
+                PicImagen.Image = Image.FromFile((pRutaImagenesOdontograma & LabelTratamientoImagen.Text.ToLower).Replace("\", IO.Path.DirectorySeparatorChar))
             Else
                 SinImagen()
             End If
@@ -989,7 +990,7 @@ Public Class FormPlantillasTratamientos
         ' picture and the stored name unchanged.
         If frm.NombreImagenRetornada <> "" Then
             Try
-                PictureBoxTratamientoImagen.Image = Image.FromFile(pRutaImagenesOdontograma & frm.NombreImagenRetornada)
+                PictureBoxTratamientoImagen.Image = Image.FromFile((pRutaImagenesOdontograma & frm.NombreImagenRetornada.ToLower).Replace("\", IO.Path.DirectorySeparatorChar))
                 LabelTratamientoImagen.Text = frm.NombreImagenRetornada
             Catch ex As Exception
             End Try
