@@ -94,6 +94,8 @@ Public Class FormConfiHorizontal
     End Sub
 
     Private Sub FormConfiHorizontal_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' Mono leaves the row being edited in the grid outside the table until it is ended
+        Dgv.EndEdit() : Me.BindingContext(Dgv.DataSource).EndCurrentEdit()
         ' --- Comprobaciones... se hacen con la grid y no con la DS penando que están tanto en la grid como en la clase
         Dim hayServidor As Boolean = False
 
@@ -112,8 +114,6 @@ Public Class FormConfiHorizontal
         End If
         ' ---
 
-        ' Mono leaves the row being edited in the grid outside the table until it is ended
-        Me.BindingContext(Dgv.DataSource).EndCurrentEdit()
         Dim dt As DataTable = DScomun.Tables("CONFI_HORIZONTAL").GetChanges
 
         ' GetChanges returns Nothing when the table has no pending edits, so nothing is saved in

@@ -915,7 +915,7 @@ Public Class FormMain
                                                New Rectangle(0, 0, logoRedimensionado.Width, logoRedimensionado.Height), _
                                                0, 0, logoOriginal.Width, logoOriginal.Height, _
                                                GraphicsUnit.Pixel)
-                            logoRedimensionado.Save(carpetaDatos & "Logo.jpg", ImageFormat.Jpeg)
+                            logoRedimensionado.Save((carpetaDatos & "Logo.jpg").Replace("\", IO.Path.DirectorySeparatorChar), ImageFormat.Jpeg)
 
                         Else
                             ' An image already within the limit is copied byte for byte, with no
@@ -941,7 +941,7 @@ Public Class FormMain
                                                New Rectangle(0, 0, logoRedimensionado.Width, logoRedimensionado.Height), _
                                                0, 0, logoOriginal.Width, logoOriginal.Height, _
                                                GraphicsUnit.Pixel)
-                            logoRedimensionado.Save(carpetaDatos & "Logo.jpg", ImageFormat.Jpeg)
+                            logoRedimensionado.Save((carpetaDatos & "Logo.jpg").Replace("\", IO.Path.DirectorySeparatorChar), ImageFormat.Jpeg)
                         Else
                             My.Computer.FileSystem.CopyFile(fileName, carpetaDatos & "Logo.jpg", True)
                         End If
@@ -979,7 +979,7 @@ Public Class FormMain
                                                New Rectangle(0, 0, logoRedimensionado.Width, logoRedimensionado.Height), _
                                                0, 0, logoOriginal.Width, logoOriginal.Height, _
                                                GraphicsUnit.Pixel)
-                            logoRedimensionado.Save(carpetaDatos & "Logo.png", ImageFormat.Png)
+                            logoRedimensionado.Save((carpetaDatos & "Logo.png").Replace("\", IO.Path.DirectorySeparatorChar), ImageFormat.Png)
 
                         Else
                             My.Computer.FileSystem.CopyFile(fileName, carpetaDatos & "Logo.png", True)
@@ -1001,7 +1001,7 @@ Public Class FormMain
                                                New Rectangle(0, 0, logoRedimensionado.Width, logoRedimensionado.Height), _
                                                0, 0, logoOriginal.Width, logoOriginal.Height, _
                                                GraphicsUnit.Pixel)
-                            logoRedimensionado.Save(carpetaDatos & "Logo.png", ImageFormat.Png)
+                            logoRedimensionado.Save((carpetaDatos & "Logo.png").Replace("\", IO.Path.DirectorySeparatorChar), ImageFormat.Png)
                         Else
                             My.Computer.FileSystem.CopyFile(fileName, carpetaDatos & "Logo.png", True)
                         End If
