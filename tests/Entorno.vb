@@ -37,7 +37,7 @@ Public Module Entorno
     ''' <summary>The window (control) whose text fits the pattern, waiting up to 30 s for it; "" if none shows.</summary>
     Public Function Ventana(patron As String) As String
         For intento = 1 To 150
-            Dim encontrada = Xdotool("search --name """ & patron & """")
+            Dim encontrada = Xdotool("search --onlyvisible --name """ & patron & """")
             If encontrada <> "" Then Return encontrada.Split(ChrW(10))(0)
             Threading.Thread.Sleep(200)
         Next
@@ -50,10 +50,14 @@ Public Module Entorno
         Xdotool("mousemove --window " & ventanaBoton & " 10 5 click 1")
     End Sub
 
+    ''' <summary>The answer the message boxes get: None closes them; a test that must answer Yes sets it and puts it back.</summary>
+    Public Respuesta As Windows.Forms.DialogResult = Windows.Forms.DialogResult.None
+
     Private ReadOnly cierraMensajes As New Threading.Timer(
         Sub()
             For Each ventana As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
-                If ventana.IsHandleCreated AndAlso ventana.GetType.Name = "MessageBoxForm" Then ventana.BeginInvoke(New Action(AddressOf ventana.Close))
+                If ventana.IsHandleCreated AndAlso ventana.GetType.Name = "MessageBoxForm" Then ventana.BeginInvoke(
+                    New Action(Sub() If Respuesta = Windows.Forms.DialogResult.None Then ventana.Close() Else ventana.DialogResult = Respuesta))
             Next
         End Sub, Nothing, 500, 500)
 End Module
