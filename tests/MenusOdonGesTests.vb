@@ -305,3 +305,88 @@ Public Class MenusOdonGesTests
         Assert.Equal("Festivos|Festivos|Vacaciones", Sql("SELECT VENTANA || '|' || CAMPO || '|' || Descripcion FROM OPCIONES_PREDEFINIDAS"))
     End Sub
 End Class
+
+''' <summary>
+''' Administrador › Cargar logotipo, and the two jobs that end the program, Modificar ruta datos and Crear base datos
+''' vacía, in OdonGes.exe as a process on a copy of the data folder with the demo practice, clicked with xdotool.
+''' </summary>
+Public Class MenusOdonGesProcesoTests
+    Implements IDisposable
+
+    Private ReadOnly unidad As String = Path.Combine(Entorno.Unidad, "menus-" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly datos As String = Path.Combine(unidad, "Lanletec", "Odonges") & "/"
+    Private odonGes As Process
+
+    Public Sub New()
+        My.Computer.FileSystem.CopyDirectory(Path.Combine(Entorno.Unidad, "Lanletec", "Odonges"), datos)
+        File.Copy(datos & "Base/OdongesDemo.accdb", datos & "Odonges.accdb", True)
+        ModuleMain.ccMain = "Data Source=" & datos & "Odonges.accdb"
+        ModuleMain.DScomun = New DataSet
+        ModuleMain.pConfiguracion = New ClaseSetup
+        Assert.True(ModuleMain.pConfiguracion.CargarVertical())
+        ModuleMain.pConfiguracion("CLAVE PRIMARIA", "_OCULTO", "TEXT", False) = New claseRegistro().Encriptar(Format(Now.AddDays(-1), "ddMMyyyyHHmmss"))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not odonGes.HasExited Then odonGes.Kill()
+    End Sub
+
+    ''' <summary>Starts OdonGes on unidad, enters as DR. DEMO and opens the Administrador menu's item at y.</summary>
+    Private Sub Administrador(y As Integer)
+        Dim inicio As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OdonGes.exe") & """") With {.UseShellExecute = False}
+        inicio.EnvironmentVariables("SystemDrive") = unidad
+        inicio.EnvironmentVariables("MONO_IOMAP") = "all"
+        inicio.EnvironmentVariables("LANG") = "es_ES.UTF-8"
+        odonGes = Process.Start(inicio)
+        Assert.NotEqual("", Ventana("^Identificaci"))
+        Xdotool("type demo")
+        Xdotool("key Return")
+        Dim barra As String = Ventana("^MenuStrip1$")
+        Xdotool($"mousemove --window {barra} 356 15 click 1")
+        Threading.Thread.Sleep(500)
+        Xdotool($"mousemove --window {barra} 400 {y} click 1")
+    End Sub
+
+    Private Function Usuarios(baseDatos As String) As Object
+        Return New ClassBD().EjecutarEscalar("Data Source=" & baseDatos, "SELECT COUNT(*) FROM Usuarios WHERE Nombre<>'LIBRE'", Nothing)
+    End Function
+
+    <Fact>
+    Public Sub ElLogotipoSeReduce_LaRutaDeDatosCambia_YAhiSeVaciaLaBaseDeDatos()
+        Dim otra As String = Path.Combine(unidad, "Red") & "/"
+        My.Computer.FileSystem.CopyDirectory(datos, otra)
+        Using logo As New Bitmap(640, 480)
+            logo.Save(unidad & "/logo.jpg", Imaging.ImageFormat.Jpeg)
+        End Using
+
+        Administrador(106)
+        Assert.NotEqual("", Ventana("^Open$"))
+        Xdotool($"type {unidad}/logo.jpg")
+        Xdotool("key Return")
+        Pulsar("^OK$")
+        Using reducido As Image = Image.FromFile(datos & "Logo.jpg")
+            Assert.Equal(New Size(200, 150), reducido.Size)
+        End Using
+
+        Xdotool($"mousemove --window {Ventana("^MenuStrip1$")} 356 15 click 1")
+        Threading.Thread.Sleep(500)
+        Xdotool($"mousemove --window {Ventana("^MenuStrip1$")} 400 135 click 1")
+        Xdotool($"mousemove --window {Ventana("^Configuraci")} 40 66 click 1")
+        Xdotool("key ctrl+a")
+        Xdotool($"type {otra}")
+        Pulsar("^Salvar$")
+        Pulsar("^Yes$")
+        Pulsar("^OK$")
+        Assert.True(odonGes.WaitForExit(30000))
+        Assert.Contains($"<ruta>{otra}\</ruta>", File.ReadAllText(datos & "SetupOdonges.xml"))
+
+        Administrador(179)
+        Pulsar("^Yes$")
+        Pulsar("^Yes$")
+        Pulsar("^OK$")
+        Assert.True(odonGes.WaitForExit(30000))
+        Assert.Equal(0L, Usuarios(otra & "Odonges.accdb"))
+        Assert.Equal(2L, Usuarios(Directory.GetFiles(otra & "Base", "*.bak").Single))
+        Assert.Equal(2L, Usuarios(datos & "Odonges.accdb"))
+    End Sub
+End Class
