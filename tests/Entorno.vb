@@ -25,6 +25,32 @@ Public Module Entorno
         Return "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & archivo & ";" & GesFacProMini.ModuleMain.pCredenciales
     End Function
 
+    ''' <summary>
+    ''' A built exe under mono as the start scripts run it (MONO_IOMAP, LANG), with its data folder on unidad when one is
+    ''' given; callers may add to its environment before they start it.
+    ''' </summary>
+    Public Function Programa(exe As String, unidad As String) As ProcessStartInfo
+        Dim inicio As New ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False}
+        If unidad IsNot Nothing Then inicio.EnvironmentVariables("SystemDrive") = unidad
+        inicio.EnvironmentVariables("MONO_IOMAP") = "all"
+        inicio.EnvironmentVariables("LANG") = "es_ES.UTF-8"
+        Return inicio
+    End Function
+
+    ''' <summary>The built OdonGes.exe started on unidad.</summary>
+    Public Function ArrancarOdonGes(unidad As String) As Process
+        Return Process.Start(Programa(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OdonGes.exe"), unidad))
+    End Function
+
+    ''' <summary>OdonGes started on unidad (a demo database) and entered as DR. DEMO, the login's first user.</summary>
+    Public Function EntrarComoDemo(unidad As String) As Process
+        Dim odonGes As Process = ArrancarOdonGes(unidad)
+        Assert.NotEqual("", Ventana("^Identificaci"))
+        Xdotool("type demo")
+        Xdotool("key Return")
+        Return odonGes
+    End Function
+
     ''' <summary>xdotool on the runner's X display, for the programs the tests run as processes.</summary>
     Public Function Xdotool(argumentos As String) As String
         Using proceso = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True})

@@ -155,14 +155,7 @@ Public Class SincronizarUsuariosTests
 
     ''' <summary>Starts OdonGes on unidad and enters as DR. DEMO; returns the window's menu bar.</summary>
     Private Function Entrar() As String
-        Dim inicio As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OdonGes.exe") & """") With {.UseShellExecute = False}
-        inicio.EnvironmentVariables("SystemDrive") = unidad
-        inicio.EnvironmentVariables("MONO_IOMAP") = "all"
-        inicio.EnvironmentVariables("LANG") = "es_ES.UTF-8"
-        odonGes = Process.Start(inicio)
-        Assert.NotEqual("", Ventana("^Identificaci"))
-        Xdotool("type demo")
-        Xdotool("key Return")
+        odonGes = EntrarComoDemo(unidad)
         Return Ventana("^MenuStrip1$")
     End Function
 

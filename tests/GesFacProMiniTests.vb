@@ -34,11 +34,7 @@ Public Class GesFacProMiniInicioTests
 
     ''' <summary>Runs the exe on unidad; types cif into the first-run box (Nothing: none asked, "": left empty); presses OK on the last message.</summary>
     Private Shared Function Iniciar(unidad As String, cif As String) As String
-        Dim inicio As New ProcessStartInfo("mono", """" & GetType(ModuleMain).Assembly.Location & """") With {.UseShellExecute = False}
-        inicio.EnvironmentVariables("SystemDrive") = unidad
-        inicio.EnvironmentVariables("MONO_IOMAP") = "all"
-        inicio.EnvironmentVariables("LANG") = "es_ES.UTF-8"
-        Using programa As Process = Process.Start(inicio)
+        Using programa As Process = Process.Start(Entorno.Programa(GetType(ModuleMain).Assembly.Location, unidad))
             If cif IsNot Nothing Then
                 Assert.NotEqual("", Ventana("^Primera ejecuci"))
                 If cif <> "" Then Xdotool("type " & cif)

@@ -333,14 +333,7 @@ Public Class MenusOdonGesProcesoTests
 
     ''' <summary>Starts OdonGes on unidad, enters as DR. DEMO and opens the Administrador menu's item at y.</summary>
     Private Sub Administrador(y As Integer)
-        Dim inicio As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OdonGes.exe") & """") With {.UseShellExecute = False}
-        inicio.EnvironmentVariables("SystemDrive") = unidad
-        inicio.EnvironmentVariables("MONO_IOMAP") = "all"
-        inicio.EnvironmentVariables("LANG") = "es_ES.UTF-8"
-        odonGes = Process.Start(inicio)
-        Assert.NotEqual("", Ventana("^Identificaci"))
-        Xdotool("type demo")
-        Xdotool("key Return")
+        odonGes = EntrarComoDemo(unidad)
         Dim barra As String = Ventana("^MenuStrip1$")
         Xdotool($"mousemove --window {barra} 356 15 click 1")
         Threading.Thread.Sleep(500)

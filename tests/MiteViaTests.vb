@@ -48,9 +48,7 @@ Public Class MiteViaTests
     End Sub
 
     Private Sub Arrancar()
-        Dim inicio As New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(carpeta, "MiteVia.exe") & """") With {.UseShellExecute = False}
-        inicio.EnvironmentVariables("MONO_IOMAP") = "all"
-        inicio.EnvironmentVariables("LANG") = "es_ES.UTF-8"
+        Dim inicio As Diagnostics.ProcessStartInfo = Programa(Path.Combine(carpeta, "MiteVia.exe"), Nothing)
         inicio.EnvironmentVariables("http_proxy") = "http://127.0.0.1:" & puerto
         miteVia = Diagnostics.Process.Start(inicio)
     End Sub

@@ -30,11 +30,7 @@ Public Class OdonGesArranqueTests
     End Sub
 
     Private Sub Arrancar()
-        Dim inicio As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OdonGes.exe") & """") With {.UseShellExecute = False}
-        inicio.EnvironmentVariables("SystemDrive") = unidad
-        inicio.EnvironmentVariables("MONO_IOMAP") = "all"
-        inicio.EnvironmentVariables("LANG") = "es_ES.UTF-8"
-        odonGes = Process.Start(inicio)
+        odonGes = ArrancarOdonGes(unidad)
     End Sub
 
     Private Function Valor(clave As String) As Object
