@@ -21,6 +21,8 @@ Public Class FormAgendaTests
         ModuleMain.UnaAgendaPorTitular = False
         ModuleMain.pIdCitaCortar = 0
         ModuleMain.pIidCitaCopiar = 0
+        ' In place of the demo's own weekly templates
+        bd.EjecutarComando(ccMain, "DELETE FROM AGENDA_PLANTILLAS", Nothing, False)
         Dim plantilla As Integer = bd.EjecutarComando(ccMain, "INSERT INTO AGENDA_PLANTILLAS (Intervalo, Desde, Hasta, Operario, Dias) VALUES (15, '09:00', '12:00', 1, 'L,M,X,J,V')", Nothing, True)
         For minutos As Integer = 0 To 180 Step 15
             Dim hora As String = Format(DateAdd(DateInterval.Minute, minutos, #9:00:00 AM#), "HH:mm")

@@ -83,7 +83,8 @@ CREATE VIEW V_AGENDA_IMPRIMIR AS SELECT A.Id, A.Fecha, A.HoraI, A.HoraF, A.Pacie
   FROM AGENDA_CITACION A LEFT JOIN PACIENTES P ON P.cp = A.PacienteId LEFT JOIN Usuarios U ON U.Id = A.TitularId;
 CREATE VIEW V_NANA AS SELECT A.Id, A.Fecha, A.HoraI, A.HoraF, A.Paciente, A.PacienteId, A.Motivo, A.MotivoId, A.TitularId, A.Telefono,
   A.Movil, A.Notas, A.EstadoId, U.NombreCorto FROM AGENDA_CITACION A LEFT JOIN Usuarios U ON U.Id = A.TitularId;
-CREATE VIEW V_FESTIVOS AS SELECT F.Id, F.Fecha, F.Motivo, F.UsuarioId, U.NombreCorto AS Titular
+CREATE VIEW V_FESTIVOS AS SELECT F.Id, F.Fecha, F.Motivo, F.UsuarioId,
+  CASE WHEN F.UsuarioId = 0 THEN 'TODOS' ELSE U.NombreCorto END AS Titular
   FROM FESTIVOS F LEFT JOIN Usuarios U ON U.Id = F.UsuarioId;
 CREATE VIEW V_GESTION_DOCUMENTAL AS SELECT G.Id, G.Fecha, T.Tipo, G.Nota, G.TipoId, G.Extension, G.PacienteId
   FROM GESTION_DOCUMENTAL G LEFT JOIN GESTION_DOCUMENTAL_TIPOS T ON T.Id = G.TipoId;

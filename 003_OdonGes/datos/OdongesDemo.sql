@@ -28,9 +28,9 @@ INSERT INTO ESTADOS_LEYENDAS (Id, Numero, Leyenda, Color) VALUES (10, 2, 'EN SAL
 INSERT INTO PACIENTES (cp, HC, NIF, Nombre, Apellidos, Direccion, CPostal, Localidad, Provincia, Telefono, Movil, FechaN, F_Ult_Act,
   Sexo, MedicoId, TutorId) VALUES
   (1, 1, '00000001R', 'LUISA', 'FERNANDEZ MEJIAS', 'C/. CALLE EJEMPLO, 2', '00000', 'CIUDAD EJEMPLO', 'PROVINCIA EJEMPLO',
-   '928123123', '667123123', '1975-04-12 00:00:00', '2024-01-10 00:00:00', 'MUJER', 1, 0),
+   '928123123', '667123123', '1975-04-12 00:00:00', '2024-01-10 00:00:00', 'M', 1, 0),
   (2, 2, '', 'MARIANO', 'SOCORRO FERNANDEZ', 'C/. CALLE EJEMPLO, 2', '00000', 'CIUDAD EJEMPLO', 'PROVINCIA EJEMPLO',
-   '928123123', '667123123', '2012-09-03 00:00:00', '2024-01-10 00:00:00', 'HOMBRE', 1, 1);
+   '928123123', '667123123', '2012-09-03 00:00:00', '2024-01-10 00:00:00', 'H', 1, 1);
 
 INSERT INTO O_TRATAMIENTOS_GRUPOS (C_grupo, Grupo, ColorGrupo) VALUES
   ('01', 'PREVENTIVA', -8355585), ('02', 'CONSERVADORA', -32640), ('03', 'ENDODONCIA', -8323200), ('04', 'PROTESIS', -128);
@@ -48,3 +48,14 @@ INSERT INTO O_TRATAMIENTOS (cp, Fecha, Codigo, Pieza, Fase, Superficies, C_medic
   (1, '2024-01-10 00:00:00', '0201', 36, 1, '1;3', 1, 0, '', 0),
   (1, '2024-01-10 00:00:00', '0202', 36, 2, '1;3', 1, 50, 'Pendiente de hacer', 0),
   (2, '2024-01-10 00:00:00', '0102', 46, 4, '', 1, 25, '', 0);
+
+-- DR. DEMO's weekly diary, the slots CrearRegistrosDemo books in: Monday, Wednesday and Friday mornings every 15 minutes,
+-- the other days afternoons every 30 minutes, each slot available.
+INSERT INTO AGENDA_PLANTILLAS (Id, Intervalo, Desde, Hasta, Operario, Dias, Huecos) VALUES
+  (1, 15, '09:00', '14:00', 1, 'L,X,V', 0), (2, 30, '15:00', '20:00', 1, 'M,J,S,D', 0);
+INSERT INTO AGENDA_PLANTILLA_HORAS (Plantilla_Id, Hora) VALUES
+  (1, '09:00'), (1, '09:15'), (1, '09:30'), (1, '09:45'), (1, '10:00'), (1, '10:15'), (1, '10:30'), (1, '10:45'), (1, '11:00'),
+  (1, '11:15'), (1, '11:30'), (1, '11:45'), (1, '12:00'), (1, '12:15'), (1, '12:30'), (1, '12:45'), (1, '13:00'), (1, '13:15'),
+  (1, '13:30'), (1, '13:45'), (1, '14:00'),
+  (2, '15:00'), (2, '15:30'), (2, '16:00'), (2, '16:30'), (2, '17:00'), (2, '17:30'), (2, '18:00'), (2, '18:30'), (2, '19:00'),
+  (2, '19:30'), (2, '20:00');
