@@ -160,26 +160,45 @@ Public Class FormPacienteTests
     End Sub
 
     <Fact>
-    Public Sub UnaImagenElegidaSeGuardaConLaFraseEnImagenesPacientes()
+    Public Sub DosImagenesElegidasEnLaCarpetaDelDialogo_SeGuardanConLaFraseEnImagenesPacientes()
         ModuleMain.pConfiguracion("FRASE PARA INCRUSTAR EN FOTOS", "FOTOS", "TEXT", False) = "CLINICA"
         Dim cp As Integer = NuevoPaciente("RUIZ", "EVA", #3/15/1990#)
-        Dim foto As String = "foto " & Guid.NewGuid.ToString("N")
-        Dim origen As String = Path.Combine(Path.GetTempPath, foto & ".jpg")
-        Using azul As New Drawing.Bitmap(400, 300), dibujo As Drawing.Graphics = Drawing.Graphics.FromImage(azul)
-            dibujo.Clear(Drawing.Color.Navy)
-            azul.Save(origen, Drawing.Imaging.ImageFormat.Jpeg)
-        End Using
+        ' The folder the dialog opens in (FormImagenes' RutaImagenesCamara), with two pictures
+        Dim carpetaDialogo As String = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures)
+        Directory.CreateDirectory(carpetaDialogo)
+        Dim fotos As String() = {"foto " & Guid.NewGuid.ToString("N"), "foto " & Guid.NewGuid.ToString("N")}
+        For Each foto As String In fotos
+            Using azul As New Drawing.Bitmap(400, 300), dibujo As Drawing.Graphics = Drawing.Graphics.FromImage(azul)
+                dibujo.Clear(Drawing.Color.Navy)
+                azul.Save(Path.Combine(carpetaDialogo, foto & ".jpg"), Drawing.Imaging.ImageFormat.Jpeg)
+            End Using
+        Next
         Using ficha As FormPaciente = AbrirFicha(cp), imagenes As FormImagenes = Mostrar(ficha.NuevasImagenes())
+            ' In the dialog, both names typed in its file name box, then Open
+            Dim control = Function(nombre As String) CType(GetType(FileDialog).GetField(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(imagenes.OpenFileDialog1), Windows.Forms.Control)
+            Dim reloj As New Windows.Forms.Timer With {.Interval = 100}
+            AddHandler reloj.Tick, Sub()
+                                       If Not control("openSaveButton").Visible Then Return
+                                       reloj.Dispose()
+                                       control("fileNameComboBox").Text = String.Join(" ", fotos.Select(Function(foto) """" & foto & ".jpg"""))
+                                       CType(control("openSaveButton"), Windows.Forms.Button).PerformClick()
+                                   End Sub
+            reloj.Start()
             Pulsar(imagenes.BtnNuevaImagen)
-            imagenes.OpenFileDialog1.FileName = origen
+            Pulsar(imagenes.BtnImagen)
             Pulsar(imagenes.BtnAceptarNuevo)
         End Using
-        Dim guardada As String = String.Format("DGI_EVARUIZ_{0}_{1}.jpg", cp, foto.Replace(" ", ""))
-        Assert.Equal(guardada, Valor("SELECT Nombre FROM IMAGENES WHERE Cp=@p1 AND TABLA='TODAS'", cp))
-        Using imagen As New Drawing.Bitmap(Path.Combine(Unidad, "Lanletec", "Odonges", "Imagenes", "Pacientes", guardada))
-            Dim amarillos = From x In Enumerable.Range(0, 80) Let color = imagen.GetPixel(x, 10) Where color.R > 180 AndAlso color.G > 180 AndAlso color.B < 120
-            Assert.NotEmpty(amarillos)
-        End Using
+        Dim pacientes As String = Path.Combine(Unidad, "Lanletec", "Odonges", "Imagenes", "Pacientes")
+        For Each foto As String In fotos
+            Dim guardada As String = String.Format("EVARUIZ_{0}_{1}.jpg", cp, foto.Replace(" ", ""))
+            Assert.Equal(1L, Valor("SELECT COUNT(*) FROM IMAGENES WHERE Cp=@p1 AND TABLA='TODAS' AND Nombre='DGI_" & guardada & "'", cp))
+            Assert.True(File.Exists(Path.Combine(pacientes, "Thumbnail_" & guardada)))
+            Using imagen As New Drawing.Bitmap(Path.Combine(pacientes, "DGI_" & guardada))
+                Dim amarillos = From x In Enumerable.Range(0, 80) Let color = imagen.GetPixel(x, 10) Where color.R > 180 AndAlso color.G > 180 AndAlso color.B < 120
+                Assert.NotEmpty(amarillos)
+            End Using
+            File.Delete(Path.Combine(carpetaDialogo, foto & ".jpg"))
+        Next
     End Sub
 
     <Fact>
@@ -207,7 +226,7 @@ Public Class FormPacienteTests
     End Sub
 
     <Fact>
-    Public Sub ElConsentimientoDeUnMenorSaleEnPdfConSusDatosLosDeSuTutorYSuMedico()
+    Public Sub ElConsentimientoDeUnMenorSaleEnPdfConSusDatosLosDeSuTutorYSuMedico_UnSegundoLoSustituye()
         bd.EjecutarComando(ModuleMain.ccMain, "UPDATE Usuarios SET Nombre=@p1, EsMedico=1, Activo=1, Genero=0 WHERE Id=1", New Dictionary(Of String, Object) From {{"@p1", "LAURA GOMEZ"}}, False)
         bd.EjecutarConsulta(ModuleMain.DScomun, "SELECT * FROM Usuarios", "USUARIOS", Nothing, False, True)
         bd.EjecutarComando(ModuleMain.ccMain, "INSERT INTO CONSENTIMIENTOS_TXT (TITULO, CONTENIDO) VALUES ('IMPLANTE', 'Autoriza a [DOCTOR] en la zona [ZONA].')", Nothing, False)
@@ -223,13 +242,26 @@ Public Class FormPacienteTests
             consentimiento.GroupBox1.Controls("TextBoxZONA").Text = "36"
             Pulsar(consentimiento.ButtonGenerar)
         End Using
-        Dim pdf As New iTextSharp.text.pdf.PdfReader(Path.Combine(Unidad, "Lanletec", "Odonges", "Consentimientos", "Consentimiento.pdf"))
-        Dim texto As String = Text.Encoding.GetEncoding(1252).GetString(pdf.GetPageContent(1))
-        pdf.Close()
+        Dim texto As String = TextoDelConsentimiento()
         Assert.Contains("PACIENTE: D. LUIS PEREZ RUIZ, de 11 años de edad, con DNI 12345678Z", texto)
         Assert.Contains("D. EVA RUIZ, de ", texto)
         Assert.Contains("Autoriza a la Dra. Dña. LAURA GOMEZ en la zona 36.", texto)
+
+        Using ficha As FormPaciente = AbrirFicha(menor), consentimiento As FormGenerarConsentimientoTxt = Mostrar(ficha.NuevoConsentimiento())
+            AlAbrirse(Of FormConsentimientosTxt)(Sub(lista) Pulsar(lista.ButtonCapturar))
+            Pulsar(consentimiento.ButtonSeleccionarConsentimiento)
+            consentimiento.GroupBox1.Controls("TextBoxZONA").Text = "46"
+            Pulsar(consentimiento.ButtonGenerar)
+        End Using
+        Assert.Contains("Autoriza a la Dra. Dña. LAURA GOMEZ en la zona 46.", TextoDelConsentimiento())
     End Sub
+
+    Private Shared Function TextoDelConsentimiento() As String
+        Dim pdf As New iTextSharp.text.pdf.PdfReader(Path.Combine(Unidad, "Lanletec", "Odonges", "Consentimientos", "Consentimiento.pdf"))
+        Dim texto As String = Text.Encoding.GetEncoding(1252).GetString(pdf.GetPageContent(1))
+        pdf.Close()
+        Return texto
+    End Function
 
     <Fact>
     Public Sub LaCuentaContableSeCreaEnFacturacionYQuedaEnLaFicha()

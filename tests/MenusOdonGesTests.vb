@@ -79,6 +79,21 @@ Public Class MenusOdonGesTests
     End Sub
 
     <Fact>
+    Public Sub TiposDeDocumento_UnoNuevoEsLaUnicaFilaNueva_YSeVuelvenACargar()
+        Assert.True(CargarTiposDocumento())
+        Respuesta = DialogResult.Yes
+        Using tipos As New FormGesDocTipos
+            tipos.Show()
+            Escribir(tipos.Dgv, 0, "Tipo", "RADIOGRAFIA")
+            ' Enter: on to the grid's next new row, which Mono binds to the table as well
+            tipos.Dgv.CurrentCell = tipos.Dgv.Rows(1).Cells("Tipo")
+            tipos.Close()
+        End Using
+        Assert.Equal("RADIOGRAFIA", Sql("SELECT GROUP_CONCAT(IFNULL(Tipo, 'NULL')) FROM GESTION_DOCUMENTAL_TIPOS"))
+        Assert.True(CargarTiposDocumento())
+    End Sub
+
+    <Fact>
     Public Sub Parametros_ElValorEscritoSeGuardaYSeAplica()
         Using parametros As New FormConfiVertical
             parametros.Show()
@@ -107,6 +122,21 @@ Public Class MenusOdonGesTests
             puestos.Close()
         End Using
         Assert.Equal("PDF|1", Sql("SELECT ImpresoraRecetas || '|' || Servidor FROM CONFI_HORIZONTAL WHERE Estacion=1"))
+    End Sub
+
+    <Fact>
+    Public Sub ParametrosPC_EnUnaClinicaNuevaElPuesto1EsElServidor_YSeCierraSinCambios()
+        Sql("UPDATE CONFI_HORIZONTAL SET NombrePC='PC1' WHERE Estacion=1")
+        Assert.True(pConfiguracion.CargarHorizontal())
+        puestoId = 1
+        GestionaSesion()
+        Using puestos As New FormConfiHorizontal
+            puestos.Show()
+            Assert.True(CBool(puestos.Dgv.Rows(0).Cells("Servidor").Value))
+            puestos.Close()
+            Assert.False(puestos.Visible)
+        End Using
+        Assert.Equal("1|1", Sql("SELECT Servidor || '|' || SesionIniciada FROM CONFI_HORIZONTAL WHERE Estacion=1"))
     End Sub
 
     <Fact>

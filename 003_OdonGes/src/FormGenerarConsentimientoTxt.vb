@@ -226,11 +226,13 @@ Public Class FormGenerarConsentimientoTxt
         Dim pdfFicheroSalida As String = "Consentimiento.pdf"
         ' Margins in points: 50 left and right, 25 top and bottom.
         Dim pdfDoc As New iTextSharp.text.Document(iTextSharp.text.PageSize.A4, 50.0F, 50.0F, 25.0F, 25.0F)
+        Dim pdfStream As FileStream
         Try
             ' FileMode.Create overwrites the single fixed file name, so only the last document
             ' generated is kept. If the file cannot be created, the method exits before the
             ' document is opened.
-            iTextSharp.text.pdf.PdfWriter.GetInstance(pdfDoc, New FileStream(carpetaDatos & "Consentimientos\" & pdfFicheroSalida, FileMode.Create))
+            pdfStream = New FileStream(carpetaDatos & "Consentimientos\" & pdfFicheroSalida, FileMode.Create)
+            iTextSharp.text.pdf.PdfWriter.GetInstance(pdfDoc, pdfStream)
         Catch ex As Exception
             Cursor = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Critical)
@@ -434,8 +436,10 @@ Public Class FormGenerarConsentimientoTxt
         Parrafo.Add(New iTextSharp.text.Chunk(CadenaFinal, Parrafo.Font))
         pdfDoc.Add(Parrafo)
 
-        ' The document must be closed before it is opened below, so the file is complete on disk.
+        ' The document and its file must be closed before it is opened below, so the file is complete on disk; the
+        ' writer leaves the stream open.
         pdfDoc.Close()
+        pdfStream.Close()
         Try
             Process.Start(carpetaDatos & "Consentimientos\" & pdfFicheroSalida)
         Catch ex As Exception

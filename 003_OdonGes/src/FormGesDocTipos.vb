@@ -103,6 +103,10 @@ Public Class FormGesDocTipos
         Dim dtaCambios As New Data.DataTable
         ' Mono leaves the row being edited in the grid outside the table until it is ended
         Dgv.EndEdit() : Me.BindingContext(Dgv.DataSource).EndCurrentEdit()
+        ' and binds the grid's empty new row to it as well, also while the table is reloaded: only the rows typed are
+        ' kept, and the grid lets go of the table before it is saved
+        For Each filaVacia As DataRow In DScomun.Tables(tabla).Select("Tipo IS NULL", "", DataViewRowState.Added) : filaVacia.Delete() : Next
+        Dgv.DataSource = Nothing
         ' GetChanges returns Nothing when there are no pending changes, hence the check below.
         dtaCambios = DScomun.Tables(tabla).GetChanges()
         If (Not dtaCambios Is Nothing) AndAlso dtaCambios.Rows.Count > 0 Then

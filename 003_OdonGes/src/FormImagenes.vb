@@ -101,7 +101,7 @@ Public Class FormImagenes
         PanFotosHor.Width = 0
         ' FileNames and SafeFileNames share order; index i also names the preview matched on save.
         For i = 0 To OpenFileDialog1.SafeFileNames.Length - 1
-            RutaYfichero = OpenFileDialog1.FileNames(i)
+            RutaYfichero = OpenFileDialog1.FileNames(i).Replace("\", IO.Path.DirectorySeparatorChar)
             If RutaYfichero = "" Then Exit Sub
             NombreFichero = OpenFileDialog1.SafeFileNames(i)
             LabWait.Text = NombreFichero
@@ -660,7 +660,7 @@ Public Class FormImagenes
         Application.DoEvents()
 
         For i = 0 To OpenFileDialog1.SafeFileNames.Length - 1
-            RutaYfichero = OpenFileDialog1.FileNames(i)
+            RutaYfichero = OpenFileDialog1.FileNames(i).Replace("\", IO.Path.DirectorySeparatorChar)
             NombreFichero = OpenFileDialog1.SafeFileNames(i)
             LabWait.Text = NombreFichero
             Application.DoEvents()
