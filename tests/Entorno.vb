@@ -45,11 +45,19 @@ Public Module Entorno
     ''' <summary>OdonGes started on unidad (a demo database) and entered as DR. DEMO, the login's first user.</summary>
     Public Function EntrarComoDemo(unidad As String) As Process
         Dim odonGes As Process = ArrancarOdonGes(unidad)
-        Assert.NotEqual("", Ventana("^Identificaci"))
-        Xdotool("type demo")
-        Xdotool("key Return")
+        IdentificarseComoDemo()
         Return odonGes
     End Function
+
+    ''' <summary>The login, when it shows, answered with DR. DEMO's password typed in its box.</summary>
+    Public Sub IdentificarseComoDemo()
+        Dim identificacion As String = Ventana("^Identificaci")
+        Assert.NotEqual("", identificacion)
+        ' A click in the password box: the window may come up without the focus
+        Xdotool($"mousemove --window {identificacion} 242 52 click 1")
+        Xdotool("type demo")
+        Xdotool("key Return")
+    End Sub
 
     ''' <summary>xdotool on the runner's X display, for the programs the tests run as processes.</summary>
     Public Function Xdotool(argumentos As String) As String

@@ -160,14 +160,14 @@ Public Class SincronizarUsuariosTests
     End Function
 
     ''' <summary>A menu's second item: the menu at x on the bar, the item below it at x2.</summary>
-    Private Shared Sub SegundaOpcion(barra As String, x As Integer, x2 As Integer)
+    Friend Shared Sub SegundaOpcion(barra As String, x As Integer, x2 As Integer)
         Xdotool($"mousemove --window {barra} {x} 15 click 1")
         Threading.Thread.Sleep(500)
         Xdotool($"mousemove --window {barra} {x2} 62 click 1")
     End Sub
 
     ''' <summary>Odonges › Finalizar, confirmed; the compactor the server station starts is not built here: its error is passed.</summary>
-    Private Shared Sub Finalizar(barra As String)
+    Friend Shared Sub Finalizar(barra As String)
         SegundaOpcion(barra, 251, 279)
         Pulsar("^Yes$")
         Pulsar("^OK$")

@@ -41,22 +41,42 @@ Public Class OdonGesArranqueTests
         pConfiguracion("CLAVE PRIMARIA", "_OCULTO", "TEXT", False) = New claseRegistro().Encriptar(Format(Now.AddDays(dias), "ddMMyyyyHHmmss"))
     End Sub
 
+    ''' <summary>The demo database in use, its demo started yesterday.</summary>
+    Private Sub DemoEmpezadaAyer()
+        File.Copy(datos & "Base/OdongesDemo.accdb", datos & "Odonges.accdb", True)
+        ModuleMain.ccMain = trabajo
+        Assert.True(pConfiguracion.CargarVertical())
+        EmpezarDemo(-1)
+    End Sub
+
     <Fact>
-    Public Sub PrimeraEjecucion_ConLaEmpresaDemo_GrabaElInicioDeLaDemoYPideLaClave()
+    Public Sub PrimeraEjecucion_ConLaEmpresaDemo_GrabaElInicioDeLaDemoPideLaClave_YLaAgendaDelDoctorSeAbre()
         Arrancar()
         Pulsar("USAR EMPRESA DEMO")
         Assert.NotEqual("", Ventana("^Identificaci"))
         Dim registro As New claseRegistro
         Assert.Equal(1, registro.DiasTrascurridosDesdeFecha(registro.Desencriptar(Valor("CLAVE PRIMARIA"))))
         Assert.Equal("00000000T", Valor("CIF"))
+        IdentificarseComoDemo()
+        Pulsar("^DR. DEMO$")
+        Assert.NotEqual("", Ventana("^Agenda de DR. DEMO$"))
+    End Sub
+
+    <Fact>
+    Public Sub FinalizarTrasUnNo_TerminaConEstado0()
+        DemoEmpezadaAyer()
+        odonGes = EntrarComoDemo(unidad)
+        Dim barra As String = Ventana("^MenuStrip1$")
+        SincronizarUsuariosTests.SegundaOpcion(barra, 251, 279)
+        Pulsar("^No$")
+        SincronizarUsuariosTests.Finalizar(barra)
+        Assert.True(odonGes.WaitForExit(30000))
+        Assert.Equal(0, odonGes.ExitCode)
     End Sub
 
     <Fact>
     Public Sub UnaUltimaEjecucionPosteriorAHoy_AvisaYTerminaSinPedirLaClave()
-        File.Copy(datos & "Base/OdongesDemo.accdb", datos & "Odonges.accdb", True)
-        ModuleMain.ccMain = trabajo
-        Assert.True(pConfiguracion.CargarVertical())
-        EmpezarDemo(-1)
+        DemoEmpezadaAyer()
         pConfiguracion("FECHA ULTIMA EJECUCION") = Today.AddDays(1).ToShortDateString
         Arrancar()
         Assert.NotEqual("", Ventana("^Iniciando programa"))

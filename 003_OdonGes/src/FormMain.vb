@@ -284,6 +284,9 @@ Public Class FormMain
             If facturacionPresente = True Then GesFacProMini.ModuleMain.CerrarCreagestion()
 
             Me.Cursor = Cursors.Default
+            ' Mono's message boxes stay owned by this form: released now with its controls, their finalizers at End
+            ' don't lay out its toolbar again with fonts already freed.
+            Me.Dispose()
             End
         Else
             'Para evitar el cierre de la aplicación

@@ -151,6 +151,10 @@ Partial Public Class FormOdontograma
         Dim columnas() As String = {"pre", "fac", "Id_documento", "Fecha", "SubGrupo", "Pieza", "Fase", "Observaciones"}
         Dim titulos() As String = {"PRE", "FAC", "DOC", "FECHA", "TRATAMIENTO", "P", "F", "OBSERVACIONES"}
         Dim anchos() As Integer = {30, 30, 35, 80, 110, 30, 25, 150}
+        ' The grid makes its columns in the order of the table's
+        For i As Integer = 0 To columnas.Length - 1
+            vistaDGV.Table.Columns(columnas(i)).SetOrdinal(i)
+        Next
         DGV.DataSource = vistaDGV
         For Each columna As DataGridViewColumn In DGV.Columns
             Dim i As Integer = Array.IndexOf(columnas, columna.Name)
@@ -158,7 +162,6 @@ Partial Public Class FormOdontograma
             If i < 0 Then Continue For
             columna.HeaderText = titulos(i)
             columna.Width = anchos(i)
-            columna.DisplayIndex = i
         Next
         DGV.Columns("Fecha").DefaultCellStyle.Format = "d"
         For Each fila As DataGridViewRow In DGV.Rows

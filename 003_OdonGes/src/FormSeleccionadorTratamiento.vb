@@ -426,7 +426,7 @@ Public Class FormSeleccionadorTratamiento
                 ' Nothing is inserted between the folder and the file name, so
                 ' pRutaImagenesOdontograma must end with a separator. Any load failure draws a red
                 ' placeholder naming the file.
-                PicImagen.Image = Image.FromFile((pRutaImagenesOdontograma & Imagen).Replace("\", IO.Path.DirectorySeparatorChar))
+                PicImagen.Image = Image.FromFile((pRutaImagenesOdontograma & Imagen.ToLower).Replace("\", IO.Path.DirectorySeparatorChar))
                 ToolTip1.SetToolTip(PicImagen, Imagen)
             Catch ex As Exception
 

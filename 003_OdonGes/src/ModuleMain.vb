@@ -818,6 +818,7 @@ Module ModuleMain
                 ' Rows.Find needs CONFI_HORIZONTAL in DScomun with its primary key set; otherwise
                 ' Find throws.
                 drEquipo = DScomun.Tables("CONFI_HORIZONTAL").Rows.Find(1)
+                If Not drEquipo Is Nothing Then drEquipo.Item("Servidor") = True
                 If Not drEquipo Is Nothing Then drEquipo.Item("SesionIniciada") = True
 
                 puestoServidor = 1
