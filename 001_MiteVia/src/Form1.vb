@@ -30,7 +30,7 @@ Public Class Form1
             LabelAplicacionActualizar.Text = appId
             Dim fileInfo As New IO.FileInfo(carpetaDestino & appExe)
             LabelAplicacionActualizarVersion.Text = "Ver.: " & fileInfo.LastWriteTime.Year.ToString.Substring(2, 2) & "." & fileInfo.LastWriteTime.Month & "." & fileInfo.LastWriteTime.Day
-            fechaDestino = fileInfo.LastWriteTime.Day.ToString & "/" & fileInfo.LastWriteTime.Month.ToString & "/" & fileInfo.LastWriteTime.Year.ToString
+            fechaDestino = fileInfo.LastWriteTime.Date
         Else
             MsgBox("Faltan parámetros para iniciar este procedimiento.", MsgBoxStyle.Critical)
             ButtonComprobar.Enabled = False
@@ -45,7 +45,7 @@ Public Class Form1
             My.Computer.Network.DownloadFile("http://updates.example/proyectosupdate/" & appExe, carpetaOrigen & appExe, "", "", False, 100, True)
             Dim fileInfo As New IO.FileInfo(carpetaOrigen & appExe)
             LabelNuevaVersion.Text = "Ver.: " & fileInfo.LastWriteTime.Year.ToString.Substring(2, 2) & "." & fileInfo.LastWriteTime.Month & "." & fileInfo.LastWriteTime.Day
-            fechaOrigen = fileInfo.LastWriteTime.Day.ToString & "/" & fileInfo.LastWriteTime.Month.ToString & "/" & fileInfo.LastWriteTime.Year.ToString
+            fechaOrigen = fileInfo.LastWriteTime.Date
             GroupBox2.Visible = True
             ButtonComprobar.Enabled = False
             ButtonActualizar.Enabled = True
