@@ -255,8 +255,6 @@ Public Class ClaseSetup
                     Return filasEncontradas(0)("VALOR1").ToString()
                 End If
 
-            Else
-                Return ""
             End If
 
 
@@ -373,7 +371,7 @@ Public Class ClaseSetup
 
             Dim salida As Boolean
 
-            If Not _tablaConfi_vertical.Rows.Find(filtro) Is Nothing Then
+            If _tablaConfi_vertical.Rows.Find(clave) Is Nothing Then
                 If String.IsNullOrEmpty(ValorPorDefecto) = False Then
 
                     comandoSql = "INSERT INTO CONFI_VERTICAL (GRUPO,CLAVE,VALOR1,VALOR2,COMENTARIO,TIPO,POR_DEFECTO) VALUES (@GRUPO,@CLAVE,@VALOR1,@VALOR2,@COMENTARIO,@TIPO,@POR_DEFECTO)"
@@ -398,6 +396,8 @@ Public Class ClaseSetup
                         newfila("COMENTARIO") = ""
                         newfila("TIPO") = Tipo
                         newfila("POR_DEFECTO") = ValorPorDefecto
+                        _tablaConfi_vertical.Rows.Add(newfila)
+                        newfila.AcceptChanges()
 
                     End If
 
@@ -435,10 +435,11 @@ Public Class ClaseSetup
 
         If estacionAregistrar > 0 Then
 
-            comandoSql = "UPDATE CONFI_HORIZONTAL SET NombrePC=@p1 WHERE Estacion=@pId"
+            comandoSql = "UPDATE CONFI_HORIZONTAL SET NombrePC=@p1 WHERE Estacion=@pId AND NombrePC=@p2"
             listaParametros = New Dictionary(Of String, Object)
             listaParametros.Add("@p1", My.Computer.Name)
             listaParametros.Add("@pId", estacionAregistrar)
+            listaParametros.Add("@p2", "LIBRE")
 
             respComando = EjecutarComando(False, "")
             If respComando < 1 Then
