@@ -134,6 +134,8 @@ Public Class ClassBD
         Catch ex As Exception
             MsgBox("Ha ocurrido un error al cerrar la conexión con la base de datos.", MsgBoxStyle.Critical)
             SalvarError(ex.Message)
+        Finally
+            If conexion IsNot Nothing Then conexion.Close()
         End Try
         Return False
     End Function
@@ -751,6 +753,9 @@ Public Class ClassBD
         respObtenerRegistro = ObtenerRegistroConConexion(True)
         ' Key True means the read failed, so -1 is returned.
         If respObtenerRegistro.Key Then
+            If conConexion = False Then
+                CerrarConexion(True, False)
+            End If
             Return -1
         Else
             drRegistro = respObtenerRegistro.Value
@@ -806,9 +811,9 @@ Public Class ClassBD
                         listaParametros.Add("@pTipo", tipo)
                         ' The update joins the open transaction and does not commit it. The commit
                         ' happens in CerrarConexion below, or in the caller when conConexion is
-                        ' True. A result of 0 means no CONTADORES row was updated.
+                        ' True. A result of 0 means no CONTADORES row was updated, and -1 a failure.
                         respComando = EjecutarComandoConTrasaccion(False, False, True, False)
-                        If respComando = 0 Then
+                        If respComando <= 0 Then
                             resp = -1
                         End If
                     Else
@@ -818,7 +823,7 @@ Public Class ClassBD
                         listaParametros.Add("@pNumerosLibres", nuevaLista)
                         listaParametros.Add("@pTipo", tipo)
                         respComando = EjecutarComandoConTrasaccion(False, False, True, False)
-                        If respComando = 0 Then
+                        If respComando <= 0 Then
                             resp = -1
                         End If
                     End If
