@@ -393,7 +393,7 @@ Public Class ClassClientes
 
 			If compactar Then
 				'Hacemos copia de seguridad
-				Dim nombreBase As String = WeekdayName(Weekday(Now, FirstDayOfWeek.Monday), False, FirstDayOfWeek.System) & "_" & nombreBBDD
+				Dim nombreBase As String = WeekdayName(Weekday(Now, FirstDayOfWeek.Monday), False, FirstDayOfWeek.Monday) & "_" & nombreBBDD
 
 				' The copy is taken before the compactor starts, so it holds the database with the
 				' table already emptied.

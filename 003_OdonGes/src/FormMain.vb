@@ -233,7 +233,7 @@ Public Class FormMain
                     If nHorizontales = 0 Then
 
                         'Copio la BDD en zona de datos estática para evitar bloqueos a posteriori
-                        Dim rutaCopiaBdd As String = WeekdayName(Weekday(Now, Microsoft.VisualBasic.FirstDayOfWeek.Monday)) & _
+                        Dim rutaCopiaBdd As String = WeekdayName(Weekday(Now, Microsoft.VisualBasic.FirstDayOfWeek.Monday), False, Microsoft.VisualBasic.FirstDayOfWeek.Monday) & _
                                                      "_" & nombreBBDD
                         My.Computer.FileSystem.CopyFile(carpetaDatos & nombreBBDD, carpetaBase & rutaCopiaBdd, True)
 
