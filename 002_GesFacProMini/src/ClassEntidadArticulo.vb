@@ -35,9 +35,9 @@ Public Class ClassEntidadArticulo
         _ControlStock = True
         _StockMinimo = 0
         _Tipo = 0
-        ' This literal is converted to Date using the current culture's day and month order when
+        ' This default date is built from its year, month and day when
         ' the object is built.
-        _FechaUltimaCompra = "17/05/1969"
+        _FechaUltimaCompra = New Date(1969, 5, 17)
         _NumDocUltimaCompra = ""
         _IdUltimaCompra = 0
         _IdReferencia = 0
