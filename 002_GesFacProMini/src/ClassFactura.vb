@@ -1304,10 +1304,12 @@ Public Class ClassFactura
         ' line that may not exist.
         If CerrarConexion(True, operacionOk) = False Then
             InsertarLinea = 0
-        Else
+        ElseIf operacionOk Then
             'guardar valores anteriores
             entidadOld.Total = entidad.Total
             entidadOld.Pendiente = entidad.Pendiente
+        Else
+            InsertarLinea = 0
         End If
 
     End Function
@@ -1327,6 +1329,7 @@ Public Class ClassFactura
         Dim hayCambiosStock As Boolean = False
         Dim hayCambiosConcepto As Boolean = False
         Dim hayCambiosTotal As Boolean = False
+        Dim conexionAbierta As Boolean = False
 
         Try
             comandoSql = ""
@@ -1446,6 +1449,7 @@ Public Class ClassFactura
                 If CrearConexion(True, True) = False Then
                     Exit Function
                 End If
+                conexionAbierta = True
 
                 'actualizar tabla LINEAS_FACTURA
                 respComando = EjecutarComandoConTrasaccion(False, False, True)
@@ -1581,9 +1585,6 @@ Public Class ClassFactura
                                         .Add("@pImporte", item.Impuesto)
                                     End With
                                     respComando = EjecutarComandoConTrasaccion(False, False, True)
-                                    ' esValido becomes True only through an insert here. When
-                                    ' totals changed, at least one base must have Base > 0 for
-                                    ' anything to commit.
                                     If respComando > 0 Then
                                         esValido = True
                                     Else
@@ -1601,9 +1602,11 @@ Public Class ClassFactura
                     End If
                 End If
 
+                esValido = hayCambios
+                conexionAbierta = False
                 If CerrarConexion(True, esValido) = False Then
                     hayCambios = False
-                Else
+                ElseIf esValido Then
                     'guardar valores anteriores
                     entidadOld.Total = entidad.Total
                     entidadOld.Pendiente = entidad.Pendiente
@@ -1628,6 +1631,7 @@ Public Class ClassFactura
 
         Catch ex As Exception
             SalvarError("ClassFactura->ActualizarLinea" & vbCrLf & comandoSql & vbCrLf & ex.Message)
+            If conexionAbierta Then CerrarConexion(True, False)
         End Try
 
         Return hayCambios

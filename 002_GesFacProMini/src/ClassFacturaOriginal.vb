@@ -572,7 +572,7 @@ Public Class ClassFacturaOriginal
             If respComando > 0 Then commit = True
 
             ' Si el documento tiene titular, y la línea si era un importe no anticipo, actualizo las cuentas del cliente
-            If commit And entidad.IdCliente > 0 And linea.IdArticulo <> -2 Then
+            If commit And entidad.IdCliente > 0 And linea.IdArticulo <> -2 And linea.IdArticulo <> -3 And linea.IdArticulo <> -5 Then
                 ' Si solo ha cambiado el titular actualizo con los nuevos importes, si tambien ha cambiado el total, reemplazo los importes por la diferencia
                 Dim diferencia As Single = entidadOld.Total - entidad.Total
                 If Math.Round(diferencia, gNumDecimales) <> 0 Then
@@ -582,7 +582,7 @@ Public Class ClassFacturaOriginal
                     listaParametros.Add("@pImportePendiente", diferencia)
                     listaParametros.Add("@pId", entidad.IdCliente)
                     respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-                    If respComando > 0 Then commit = True
+                    If respComando <= 0 Then commit = False
                 End If
             End If
 
@@ -623,10 +623,10 @@ Public Class ClassFacturaOriginal
                     listaParametros = New Dictionary(Of String, Object)
                     listaParametros.Add("@pLineaId", linea.Id)
                     respObtenerRegistro = ObtenerRegistroConConexion(True)
-                    If respObtenerRegistro.Key Then commit = False Else drRegistro = respObtenerRegistro.Value
+                    If respObtenerRegistro.Key Then drRegistro = Nothing Else drRegistro = respObtenerRegistro.Value
                     If drRegistro Is Nothing Then commit = False
-                    idAnticipoDoc = drRegistro("Id")
-                    idAnticipoMov = drRegistro("CierreId")
+                    If commit Then idAnticipoDoc = drRegistro("Id")
+                    If commit Then idAnticipoMov = drRegistro("CierreId")
                 End If
 
                 If commit Then
@@ -953,9 +953,9 @@ Public Class ClassFacturaOriginal
                         listaParametros.Add("@pPorcentaje", bi.Tipo)
                         listaParametros.Add("@pImporte", bi.Impuesto)
                         respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-                        ' commit becomes True only in this loop and in the advance and bono steps
-                        ' below. If no base has a positive Base and neither of those steps runs,
-                        ' CerrarConexion receives False.
+                        ' commit becomes True in this loop, in the advance and bono steps below,
+                        ' and once every step has succeeded, so a line with no positive Base is
+                        ' still saved.
                         If respComando > 0 Then
                             commit = True
                         Else
@@ -1058,16 +1058,19 @@ Public Class ClassFacturaOriginal
                 End If
             End If
 
+            commit = idLinea > 0
+
         Catch ex As Exception
             SalvarError("ClassFactura->InsertarLinea" & vbNewLine & comandoSql & vbNewLine & ex.Message)
         End Try
 
         If Not CerrarConexion(True, commit) Then
             idLinea = 0
-        Else
-            ' entidadOld.Total is refreshed whenever the close succeeds, even when commit was
-            ' False.
+        ElseIf commit Then
+            ' entidadOld.Total is refreshed only when the close succeeds with commit set.
             entidadOld.Total = entidad.Total
+        Else
+            idLinea = 0
         End If
 
         Return idLinea
@@ -1085,6 +1088,7 @@ Public Class ClassFacturaOriginal
         Dim datosStock As Boolean = False
         Dim datosConcepto As Boolean = False
         Dim datosImportes As Boolean = False
+        Dim conexionAbierta As Boolean = False
 
         Try
             comandoSql = ""
@@ -1159,6 +1163,7 @@ Public Class ClassFacturaOriginal
                 If Not CrearConexion(True, True, Nothing) Then
                     Return success
                 End If
+                conexionAbierta = True
 
                 respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
                 If respComando > 0 Then success = True
@@ -1276,9 +1281,11 @@ Public Class ClassFacturaOriginal
                     End If
                 End If
 
+                conexionAbierta = False
+                commit = success
                 If Not CerrarConexion(True, commit) Then
                     success = False
-                Else
+                ElseIf commit Then
                     entidadOld.Total = entidad.Total
                 End If
 
@@ -1298,6 +1305,7 @@ Public Class ClassFacturaOriginal
 
         Catch ex As Exception
             SalvarError("ClassFactura->ActualizarLinea" & vbNewLine & comandoSql & vbNewLine & ex.Message)
+            If conexionAbierta Then CerrarConexion(True, False)
         End Try
 
         Return success
