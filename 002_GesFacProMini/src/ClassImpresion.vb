@@ -261,7 +261,9 @@ Public Class ClassImpresion
 
 
         ' The page template is drawn first so that all text lands on top of it.
-        L.DrawImage(My.Resources.DocumentoA4, New Point(desX, desY))
+        Using imgPlantilla As Image = My.Resources.DocumentoA4
+            L.DrawImage(imgPlantilla, New Point(desX, desY))
+        End Using
 
         If Not sinLogo Then
             If imagenLogo IsNot Nothing Then
@@ -384,7 +386,9 @@ Public Class ClassImpresion
                 ' amount goes into MO.
                 If UCase(NombreAppVinculada) = "GESMECANIC" And Not LineasListadoCompleto AndAlso UCase(CStr(dr("Codigo"))) = "MO" Then
                     entidadMO = dr
-                    MO += CSng(Math.Round(CSng(dr("importe")), gNumDecimales))
+                    If CLineas > PagLinea OrElse (CLineas = PagLinea AndAlso Not CasoEspecialImp) Then
+                        MO += CSng(Math.Round(CSng(dr("importe")), gNumDecimales))
+                    End If
                 Else
                     CLineas += 1
                     If CLineas > PagLinea Then
@@ -439,7 +443,6 @@ Public Class ClassImpresion
                                     PosYpunto5 += LineaAlto
 
                                     LineaCazos = 0
-                                    Dim br As New Drawing.SolidBrush(Color.FromArgb(230, 236, 238, 240))
 
                                     ' The width is measured with the 10-point font, while the line
                                     ' is drawn below with the 9-point font.
@@ -457,7 +460,7 @@ Public Class ClassImpresion
                                     If PosYpunto5 + LineaAlto * LineaCazos > desY + lineaFinal Then
                                         CasoEspecial = cada
                                         CasoEspecialImp = True
-                                        PagLinea = CLineas - 2
+                                        PagLinea = CLineas - 1
                                         LineasListadoCompleto = True
                                         Exit For
                                     End If
@@ -522,7 +525,6 @@ Public Class ClassImpresion
                     If Not String.IsNullOrEmpty(Concepto) Then
                         PosYpunto5 += LineaAlto
                         LineaCazos = 0
-                        Dim br As New Drawing.SolidBrush(Color.FromArgb(230, 236, 238, 240))
                         MySize = L.MeasureString(Concepto, Fuente10)
                         AnchoTitulo = MySize.Width
                         If AnchoTitulo > limiteAnchoLinea Then
@@ -559,7 +561,9 @@ Public Class ClassImpresion
                 Dim posMO As Integer = 240
 
                 Dim oRectMO As New Rectangle(13, 238, 188, 7)
-                L.DrawRectangle(New Drawing.Pen(Color.Black, 0.4), oRectMO)
+                Using penMO As New Drawing.Pen(Color.Black, 0.4)
+                    L.DrawRectangle(penMO, oRectMO)
+                End Using
 
                 Concepto = entidadMO("Concepto")
                 L.DrawString(Concepto, Fuente10, Brushes.Black, desX + 7, posMO)
@@ -606,7 +610,6 @@ Public Class ClassImpresion
                 If Not String.IsNullOrEmpty(Concepto) Then
                     PosYpunto5 += LineaAlto
                     LineaCazos = 0
-                    Dim br As New Drawing.SolidBrush(Color.FromArgb(230, 236, 238, 240))
                     MySize = L.MeasureString(Concepto, Fuente10)
                     AnchoTitulo = MySize.Width
                     If AnchoTitulo > limiteAnchoLinea Then
@@ -687,6 +690,7 @@ Public Class ClassImpresion
                     L.FillRectangle(Brushes.Red, desX + 7, desY + PosY, AnchoTitulo, LineaAlto)
                     L.DrawString(Concepto, FuenteCent, Brushes.White, desX + 7, desY + PosY)
                 End If
+                FuenteCent.Dispose()
             End If
 
             If Not sinPrecios Then
@@ -826,13 +830,16 @@ Public Class ClassImpresion
             ' The dashed line at 145 mm marks the boundary between the halves and is drawn only on
             ' the copy pass.
             If SegundaCopiaA5 Then
-                Dim DotLine As New Drawing.Pen(Color.LightGray, 0.5)
-                DotLine.DashStyle = Drawing.Drawing2D.DashStyle.Dash
-                L.DrawLine(DotLine, 0, 145, 220, 145)
+                Using DotLine As New Drawing.Pen(Color.LightGray, 0.5)
+                    DotLine.DashStyle = Drawing.Drawing2D.DashStyle.Dash
+                    L.DrawLine(DotLine, 0, 145, 220, 145)
+                End Using
             End If
 
             ' With desY = 150, the template and everything below are drawn in the lower half.
-            L.DrawImage(My.Resources.DocumentoA5, New Point(desX, desY))
+            Using imgPlantilla As Image = My.Resources.DocumentoA5
+                L.DrawImage(imgPlantilla, New Point(desX, desY))
+            End Using
 
             If Not sinLogo Then
                 If imagenLogo IsNot Nothing Then
@@ -1026,7 +1033,6 @@ Public Class ClassImpresion
                                     PosYpunto5 += LineaAlto
 
                                     LineaCazos = 0
-                                    Dim br As New Drawing.SolidBrush(Color.FromArgb(230, 236, 238, 240))
                                     MySize = L.MeasureString(Concepto, Fuente10)
                                     AnchoTitulo = MySize.Width
                                     If AnchoTitulo > limiteAnchoLinea Then
@@ -1036,15 +1042,15 @@ Public Class ClassImpresion
                                     ' The limit is desY + lineaFinalA5. With the defaults that is
                                     ' 7 + 94 = 101 mm in the upper half and 150 + 94 = 244 mm in
                                     ' the lower half.
-                                    If PosYpunto5 + LineaCazos > desY + lineaFinalA5 Then
+                                    If PosYpunto5 + LineaAlto * LineaCazos > desY + lineaFinalA5 Then
                                         If Not SegundaCopiaA5 Then
                                             CasoEspecial = cada
                                             CasoEspecialImp = True
-                                            PagLinea = CLineas - 2
+                                            PagLinea = CLineas - 1
                                         Else
                                             CasoEspecialII = cada
                                             CasoEspecialImpII = True
-                                            PagLineaII = CLineas - 2
+                                            PagLineaII = CLineas - 1
                                         End If
 
                                         LineasListadoCompleto = True
@@ -1056,6 +1062,7 @@ Public Class ClassImpresion
                                         L.DrawString(Concepto, Fuente9, Brushes.Black, oRect)
                                         PosYpunto5 = PosYpunto5 + (LineaAlto * LineaCazos)
 
+                                        CCasoEspecialImp = False
                                         If Not SegundaCopiaA5 Then
                                             CasoEspecial = 0
                                             CasoEspecialImp = False
@@ -1115,14 +1122,13 @@ Public Class ClassImpresion
                         If Not String.IsNullOrEmpty(Concepto) Then
                             PosYpunto5 += LineaAlto
                             LineaCazos = 0
-                            Dim br As New Drawing.SolidBrush(Color.FromArgb(230, 236, 238, 240))
                             MySize = L.MeasureString(Concepto, Fuente10)
                             AnchoTitulo = MySize.Width
                             If AnchoTitulo > limiteAnchoLinea Then
                                 LineaCazos = AnchoTitulo \ limiteAnchoLinea
                             End If
 
-                            If PosYpunto5 + LineaCazos > desY + lineaFinalA5 Then
+                            If PosYpunto5 + LineaAlto * LineaCazos > desY + lineaFinalA5 Then
 
                                 If Not SegundaCopiaA5 Then
                                     CasoNoImpNotas = cada
@@ -1168,14 +1174,13 @@ Public Class ClassImpresion
                     If Not String.IsNullOrEmpty(Concepto) Then
                         PosYpunto5 += LineaAlto
                         LineaCazos = 0
-                        Dim br As New Drawing.SolidBrush(Color.FromArgb(230, 236, 238, 240))
                         MySize = L.MeasureString(Concepto, Fuente10)
                         AnchoTitulo = MySize.Width
                         If AnchoTitulo > limiteAnchoLinea Then
                             LineaCazos = AnchoTitulo \ limiteAnchoLinea
                         End If
 
-                        If PosYpunto5 + LineaCazos > desY + lineaFinalA5 Then
+                        If PosYpunto5 + LineaAlto * LineaCazos > desY + lineaFinalA5 Then
                             If Not SegundaCopiaA5 Then
                                 CasoNoImportarProteccionDatos = cada
                                 TodoImp = True
@@ -1270,6 +1275,7 @@ Public Class ClassImpresion
                         L.FillRectangle(Brushes.Red, desX + 7, desY + PosY, AnchoTitulo, LineaAlto)
                         L.DrawString(Concepto, FuenteCent, Brushes.White, desX + 7, desY + PosY)
                     End If
+                    FuenteCent.Dispose()
                 End If
 
                 If Not sinPrecios Then
