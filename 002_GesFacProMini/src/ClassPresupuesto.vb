@@ -460,10 +460,10 @@ Public Class ClassPresupuesto
                 End If
 
                 If actualizadoLinea Then
-                    ' The header Total is rewritten only when the amount changed, and its Concepto
-                    ' only when both the amount and the line text changed. Without an amount
-                    ' change, the line update alone is committed.
-                    If cambiadoImporte Then
+                    ' The header Total is rewritten when the amount or the line text changed, and
+                    ' its Concepto only when the line text changed. Without either change, the
+                    ' line update alone is committed.
+                    If cambiadoImporte OrElse cambiadoConcepto Then
                         'se ha actualizado la línea con cambio de importe
                         'se actualiza ahora el total del documento
                         listaParametros = New Dictionary(Of String, Object)()
@@ -647,8 +647,8 @@ Public Class ClassPresupuesto
         Return True
     End Function
     ''' <summary>
-    ''' Deletes the header and then its lines in one transaction. Both statements must affect at
-    ''' least one row, or everything is rolled back.
+    ''' Deletes the header and then its lines in one transaction. The header delete must affect at
+    ''' least one row, or everything is rolled back; the lines delete may affect none.
     ''' </summary>
     Public Function EliminarDocumento() As Boolean
         Dim Resultado As Boolean = False
@@ -672,9 +672,8 @@ Public Class ClassPresupuesto
             listaParametros = New Dictionary(Of String, Object)()
             listaParametros.Add("@pIdDocumento", entidad.Id)
             respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-            ' A quote with no lines gives zero rows here, so this method never deletes such a
-            ' quote and returns False.
-            If respComando <= 0 Then EliminadoRegistro = False
+            ' A quote with no lines gives zero rows here, which still counts as deleted.
+            If respComando < 0 Then EliminadoRegistro = False
         End If
 
         'estamos listo para cerrar la conexión con o sin Commit
