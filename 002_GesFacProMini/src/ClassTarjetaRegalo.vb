@@ -89,7 +89,7 @@ Public Class ClassTarjetaRegalo
             drRegistro = respObtenerRegistro.Value
             ' The card counts as unused only while Saldo still equals Importe, compared as Single;
             ' any partial spend makes it in use.
-            If CSng(drRegistro("Importe")) = CSng(drRegistro("Saldo")) Then
+            If drRegistro IsNot Nothing AndAlso CSng(drRegistro("Importe")) = CSng(drRegistro("Saldo")) Then
                 Return False
             End If
         End If
