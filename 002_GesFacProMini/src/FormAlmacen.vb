@@ -211,11 +211,11 @@ Public Class FormAlmacen
             End If
 
             ' Incluir bajas
-            If CheckBoxBaja.Checked Then
-                ' When checked, only obsolete items (Obsoleto = True) are listed. When unchecked,
+            If Not CheckBoxBaja.Checked Then
+                ' When unchecked, obsolete items (Obsoleto = True) are left out. When checked,
                 ' Obsoleto is not filtered at all.
                 comandoSql += " AND (Obsoleto=@pObsoleto)"
-                listaParametros.Add("@pObsoleto", True)
+                listaParametros.Add("@pObsoleto", False)
             End If
 
             Select Case filtro
