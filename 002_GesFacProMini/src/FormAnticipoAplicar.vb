@@ -84,9 +84,9 @@ Public Class FormAnticipoAplicar
             Mensajin("IMPORTE NO VÁLIDO")
             Return
         End If
-        ' The cap is the pending total. Because it defaults to 0, every amount fails unless the
-        ' caller sets it.
-        If Saldo > ImportePendiente Then
+        ' The caps are the pending total and the advance balance. Because the pending total defaults
+        ' to 0, every amount fails unless the caller sets it.
+        If Saldo > ImportePendiente OrElse Saldo > AnticipoSaldo Then
             Mensajin("IMPORTE NO VÁLIDO")
             Return
         End If
