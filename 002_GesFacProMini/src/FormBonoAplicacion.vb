@@ -156,7 +156,7 @@ Public Class FormBonoAplicacion
             If IsDBNull(item.Cells("Aplicar").Value) = False AndAlso String.IsNullOrEmpty(item.Cells("Aplicar").Value) = False Then
                 ' A single bad entry cancels the whole apply. Rows already collected are dropped
                 ' and the form stays open.
-                If Integer.TryParse(item.Cells("Aplicar").Value, aplicarSesiones) = False Then
+                If Integer.TryParse(item.Cells("Aplicar").Value, aplicarSesiones) = False OrElse aplicarSesiones <= 0 Then
                     Mensajin("HAY UN VALOR A APLICAR NO VÁLIDO", True)
                     Me.Cursor = Cursors.Default : Exit Sub
                 End If
