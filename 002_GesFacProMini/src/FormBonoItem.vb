@@ -142,9 +142,8 @@ Public Class FormBonoItem
         ' about seven significant digits, so large amounts can be rounded.
         Dim Importe As Single = NumSesiones * PrecioSesion
 
-        ' A zero count or a zero price gives zero and is rejected here, as is a count and a price
-        ' of opposite sign.
-        If Importe <= 0 Then
+        ' A count or a price that is zero or negative is rejected here, as is a zero amount.
+        If NumSesiones <= 0 OrElse PrecioSesion <= 0 OrElse Importe <= 0 Then
             Mensajin("REVISE Nº SESIONES O PRECIO")
             Me.Cursor = Cursors.Default
             Exit Sub
