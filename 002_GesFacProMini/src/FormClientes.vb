@@ -264,7 +264,7 @@ Public Class FormClientes
 
         ' The grid has columns only after a table is bound, so formatting waits for the first bind
         ' and is done once.
-        If Not Me.gridFormateada Then
+        If resultado AndAlso Not Me.gridFormateada Then
             FormateaGrid()
         End If
 
@@ -347,6 +347,10 @@ Public Class FormClientes
 
             Case "ID"
 
+                If Not IsNumeric(cadena) Then
+                    Mensajin("SE ESPERA UN NÚMERO", True)
+                    Exit Sub
+                End If
                 CargarRegistros("Id", cadena)
 
             Case "NIF"
@@ -367,7 +371,7 @@ Public Class FormClientes
 
             Case "Correo"
 
-                CargarRegistros("eMail", cadena)
+                CargarRegistros("Correo", cadena)
 
             Case "Observaciones"
 
