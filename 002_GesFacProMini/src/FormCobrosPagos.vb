@@ -220,6 +220,8 @@ Public Class FormCobrosPagos
         ' Key 1 is cash. Cash leaves the till for a positive amount on "C" or a negative amount on
         ' "F". Only then does the till balance have to cover the absolute amount.
         If formaSeleccionada.Key = 1 Then 'EFECTIVO
+            ' Only the pending amount is recorded. The rest is returned as change.
+            If Math.Round(pendiente, gNumDecimales) > 0 AndAlso suministradoRedondeado > Math.Round(pendiente, gNumDecimales) Then suministradoRedondeado = Math.Round(pendiente, gNumDecimales)
             Dim Abonarle As Boolean = False
             If vieneDesde = "C" Then
                 If suministradoRedondeado > 0 Then
@@ -256,7 +258,7 @@ Public Class FormCobrosPagos
         'comprobar necesita reutilizar id cierre
         If cAsociada.abonoEfectivoCaja Then 'No tiene sentido reutilizar cierre si no se toca el efectivo
             ' A closing already picked in PanelReutilizar skips the prompts below.
-            If iDCierreReutizar > 0 Then idCierre = iDCierreReutizar
+            If iDCierreReutizar > 0 Then idCierre = iDCierreReutizar : fecha = listaAsientosBorrados.Find(Function(x) x.Id = iDCierreReutizar).Fecha
             If idCierre = 0 Then
                 If listaAsientosBorrados.Count > 0 Then
                     If listaAsientosBorrados.Count = 1 Then
