@@ -148,6 +148,7 @@ Partial Public Class FormDFactura
                 LabelCliente.Text = clienteOld
                 TextBoxDtoGlobal.Tag = dtoOld
                 TextBoxDtoGlobal.Text = dtoOld.ToString
+                CalcularTotal()
                 Mensajin("SE HA PRODUCIDO UN ERROR AL ACTUALIZAR EL TITULAR", True)
             End If
 
@@ -463,7 +464,7 @@ Partial Public Class FormDFactura
         'Verifica que no se ponga más de un servicio de mecánica.
         If UCase(TextBoxCodigo.Text) = "MO" And UCase(NombreAppVinculada) = "GESMECANIC" Then
             For Each linea As DataGridViewRow In DgvLineas.Rows
-                If UCase(CStr(linea.Cells("Codigo").Value)) = "MO" Then
+                If UCase(CStr(linea.Cells("Codigo").Value)) = "MO" And linea.Index <> indiceLinea Then
                     Mensajin("YA TIENE UNA LÍNEA EN EL DOCUMENTO CON LA MANO DE OBRA", True)
                     Me.Cursor = Cursors.Default
                     Exit Sub
