@@ -35,6 +35,7 @@ Partial Public Class FormDFactura
                     cLineaOld.Descuento = _grid.Rows(indiceLinea).Cells("Descuento").Tag
                     cLineaOld.Impuesto = _grid.Rows(indiceLinea).Cells("Impuesto").Tag
                     cLineaOld.Detalles = _grid.Rows(indiceLinea).Cells("Detalles").Value
+                    cLineaOld.IdOperario = _grid.Rows(indiceLinea).Cells("IdOperario").Value
                     _esModificacion = True
 
                 End If
@@ -88,6 +89,7 @@ Partial Public Class FormDFactura
                     _nuevaCantidad = _cantidadOriginal + cLinea.Cantidad
                     _nuevoImporte = (cLinea.PVP - cLinea.PVP * (cLinea.Descuento / 100)) * _nuevaCantidad
                     cLinea.Cantidad = _nuevaCantidad
+                    cLinea.Importe = _nuevoImporte
                 Else
                     _nuevaCantidad = cLinea.Cantidad
                     _nuevoImporte = cLinea.Importe
@@ -110,9 +112,12 @@ Partial Public Class FormDFactura
                         If cFactura.ActualizarLinea(cLinea, cLineaOld) = False Then
                             Mensajin("ERROR AL ACTUALIZAR LA LÍNEA", True)
                             If _esModificacion = True Then
+                                Dim _lineaEntrante As ClassEntidadLinea = cLinea
+                                cLinea = cLineaOld
                                 If ActualizarLineaGrid(_cantidadOriginal, _importeOriginal) Then
                                     CalcularTotal()
                                 End If
+                                cLinea = _lineaEntrante
                             End If
                             Exit Function
                         Else
@@ -454,9 +459,8 @@ Partial Public Class FormDFactura
             cLinea.IdArticulo = _grid.CurrentRow.Cells("IdArticulo").Value
             cLinea.Codigo = _grid.CurrentRow.Cells("Codigo").Value
             cLinea.Concepto = _grid.CurrentRow.Cells("Concepto").Value
-            ' CInt rounds the quantity to a whole number, half to even. For example 2.5 becomes 2
-            ' and 3.5 becomes 4.
-            cLinea.Cantidad = CInt(_grid.CurrentRow.Cells("Cantidad").Tag)
+            ' The quantity is read from Tag as it is, decimals included.
+            cLinea.Cantidad = _grid.CurrentRow.Cells("Cantidad").Tag
             cLinea.PC = _grid.CurrentRow.Cells("PC").Tag
             cLinea.PVP = _grid.CurrentRow.Cells("PVP").Tag
             cLinea.Descuento = _grid.CurrentRow.Cells("Descuento").Tag
@@ -549,6 +553,7 @@ Partial Public Class FormDFactura
                         BorrarLineaGrid()
                         Exit Sub
                     End If
+                    Exit Sub
                 End If
             End If
 
@@ -575,7 +580,7 @@ Partial Public Class FormDFactura
             cLineaOld.IdArticulo = _grid.CurrentRow.Cells("IdArticulo").Value
             cLineaOld.Codigo = _grid.CurrentRow.Cells("Codigo").Value
             cLineaOld.Concepto = _grid.CurrentRow.Cells("Concepto").Value
-            cLineaOld.Cantidad = CInt(_grid.CurrentRow.Cells("Cantidad").Tag)
+            cLineaOld.Cantidad = _grid.CurrentRow.Cells("Cantidad").Tag
             cLineaOld.PC = _grid.CurrentRow.Cells("PC").Tag
             cLineaOld.PVP = _grid.CurrentRow.Cells("PVP").Tag
             cLineaOld.Descuento = _grid.CurrentRow.Cells("Descuento").Tag

@@ -908,6 +908,7 @@ Public Class FormDPresupuesto
                         newImporte = (cLinea.PVP - (cLinea.PVP * (cLinea.Descuento / 100))) * newCantidad
                         ' cLinea carries the merged total so the database update stores it.
                         cLinea.Cantidad = newCantidad
+                        cLinea.Importe = newImporte
                     Else
                         newCantidad = cLinea.Cantidad
                         newImporte = cLinea.Importe
