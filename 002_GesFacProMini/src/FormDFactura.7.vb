@@ -66,12 +66,14 @@ Partial Public Class FormDFactura
         Else
             'EN EDICION SI AFECTA A LA BASE DE DATOS
             Me.Cursor = Cursors.WaitCursor
+            Dim fechaAnt As Date = cFactura.entidad.Fecha
+            cFactura.entidad.Fecha = dEditada
             If cFactura.ActualizarFecha() Then
 
-                cFactura.entidad.Fecha = dEditada
                 LabelFecha.Text = cFactura.entidad.Fecha.ToShortDateString
 
             Else
+                cFactura.entidad.Fecha = fechaAnt
                 Mensajin("ERROR AL MODIFICAR LA FECHA DEL DOCUMENTO", True)
             End If
             LabelFecha.Visible = True
@@ -236,8 +238,8 @@ Partial Public Class FormDFactura
             Me.Cursor = Cursors.Default
         Else
             'indico el motivo por el que no muestro el formulario
-            If saldoAnticipo < 1 Then Mensajin("ANTICIPOS. NO HAY SALDO", True)
-            If cFactura.entidad.Pendiente < 1 Then Mensajin("NO HAY IMPORTE PENDIENTE", True)
+            If saldoAnticipo <= 0 Then Mensajin("ANTICIPOS. NO HAY SALDO", True)
+            If cFactura.entidad.Pendiente <= 0 Then Mensajin("NO HAY IMPORTE PENDIENTE", True)
         End If
 
     End Sub
