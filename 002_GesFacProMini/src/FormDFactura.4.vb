@@ -101,9 +101,12 @@ Partial Public Class FormDFactura
                         ' Only a merge captured the original quantity and amount, so only a merge
                         ' is put back.
                         If _esModificacion = True Then
+                            Dim _lineaEntrante As ClassEntidadLinea = cLinea
+                            cLinea = cLineaOld
                             If ActualizarLineaGrid(_cantidadOriginal, _importeOriginal) Then
                                 CalcularTotal()
                             End If
+                            cLinea = _lineaEntrante
                         End If
                         Exit Function
                     End If
@@ -115,6 +118,13 @@ Partial Public Class FormDFactura
                                 Dim _lineaEntrante As ClassEntidadLinea = cLinea
                                 cLinea = cLineaOld
                                 If ActualizarLineaGrid(_cantidadOriginal, _importeOriginal) Then
+                                    CalcularTotal()
+                                End If
+                                cLinea = _lineaEntrante
+                            Else
+                                Dim _lineaEntrante As ClassEntidadLinea = cLinea
+                                cLinea = cLineaOld
+                                If ActualizarLineaGrid(cLineaOld.Cantidad, cLineaOld.Importe) Then
                                     CalcularTotal()
                                 End If
                                 cLinea = _lineaEntrante

@@ -438,7 +438,7 @@ Partial Public Class FormDFactura
             Exit Sub
         End If
 
-        If gExigirTitular = True Then
+        If gExigirTitular = True And cFactura.entidad.IdCliente < 1 Then
             Mensajin("FALTA EL TITULAR DEL DOCUMENTO", True)
             Me.Cursor = Cursors.Default
             Exit Sub

@@ -454,6 +454,11 @@ Public Class FormDPresupuesto
                 clienteTipoPVP = auxTipoPVPCliente
                 cPresupuesto.entidad.PorDescuento = auxDtoDoc
                 cPresupuesto.entidadTitular = auxTitular
+                LabelIdCliente.Text = auxIdCliente
+                LabelCliente.Text = auxNombreCliente
+                TextBoxDtoGlobal.Tag = auxDtoDoc
+                TextBoxDtoGlobal.Text = auxDtoDoc.ToString
+                CalcularTotal()
 
                 Mensajin("SE HA PRODUCIDO UN ERROR AL ACTUALIZAR EL TITULAR", True)
             End If
@@ -922,7 +927,7 @@ Public Class FormDPresupuesto
                             If esEdicion Then
                                 ' Only a merge kept the previous quantity and amount, so only a
                                 ' merge is rolled back here.
-                                If ActualizarLineaGrid(oldCantidad, oldImporte) Then
+                                If RestaurarLineaGrid(oldCantidad, oldImporte) Then
                                     CalcularTotal()
                                 End If
                             End If
@@ -938,7 +943,11 @@ Public Class FormDPresupuesto
 
                                     'restaurar el grid a su estado anterior
                                     If esEdicion Then
-                                        If ActualizarLineaGrid(oldCantidad, oldImporte) Then
+                                        If RestaurarLineaGrid(oldCantidad, oldImporte) Then
+                                            CalcularTotal()
+                                        End If
+                                    Else
+                                        If RestaurarLineaGrid(cLineaOld.Cantidad, cLineaOld.Importe) Then
                                             CalcularTotal()
                                         End If
                                     End If
@@ -1004,6 +1013,20 @@ Public Class FormDPresupuesto
             End Try
         End With
         Return False
+    End Function
+
+    ''' <summary>
+    ''' Writes row indiceLinea back from cLineaOld with the given quantity and amount. cLinea is
+    ''' left as it was.
+    ''' </summary>
+    Private Function RestaurarLineaGrid(cantidad As Single, importe As Single) As Boolean
+        Dim actual As ClassEntidadLinea = cLinea
+        cLinea = cLineaOld
+        Try
+            Return ActualizarLineaGrid(cantidad, importe)
+        Finally
+            cLinea = actual
+        End Try
     End Function
 
     ''' <summary>
@@ -1524,7 +1547,7 @@ Public Class FormDPresupuesto
         End If
 
         'verificar que el documento tiene titular éste ¿es obligatorio?
-        If gExigirTitular Then
+        If gExigirTitular AndAlso cPresupuesto.entidad.IdCliente < 1 Then
             Mensajin("FALTA EL TITULAR DEL DOCUMENTO", True)
             Cursor = Cursors.Default
             Exit Sub
