@@ -4,9 +4,12 @@ Public Class FormImprimirDocumento
     ''' Load reads entidad.TipoDoc, so entidad must be available before the form is shown.
     ''' </summary>
     Public cImpresion As New ClassImpresion
+    Private tipoDocOriginal As String
 
 
     Private Sub FormImprimirDocumento_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        tipoDocOriginal = cImpresion.entidad.TipoDoc
 
         ' Only invoices ("F") can switch to a receipt, so the option is hidden for any other
         ' document type.
@@ -21,7 +24,7 @@ Public Class FormImprimirDocumento
     ''' </summary>
     Private Sub ButtonImpresionFacturaA4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonImpresionA4.Click
 
-        If cImpresion.entidad.TipoDoc = "F" Then
+        If tipoDocOriginal = "F" Then
             ' An invoice with no invoice number is always printed as a receipt; the box is ticked
             ' so the screen shows the forced choice and the next check follows it.
             If String.IsNullOrEmpty(cImpresion.entidad.Factura) Then
@@ -47,10 +50,14 @@ Public Class FormImprimirDocumento
 
         If CheckBoxSinPrecios.Checked Then
             cImpresion.sinPrecios = True
+        Else
+            cImpresion.sinPrecios = False
         End If
 
         If CheckBoxSinLogo.Checked Then
             cImpresion.sinLogo = True
+        Else
+            cImpresion.sinLogo = False
         End If
 
         Dim ventana As New FormVisorDocumento
@@ -72,7 +79,7 @@ Public Class FormImprimirDocumento
     ''' </summary>
     Private Sub ButtonImpresionDirectaA4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonImpresionDirectaA4.Click
 
-        If cImpresion.entidad.TipoDoc = "F" Then
+        If tipoDocOriginal = "F" Then
             If String.IsNullOrEmpty(cImpresion.entidad.Factura) Then
                 If Not CheckBoxFacturaComoRecibo.Checked Then
                     CheckBoxFacturaComoRecibo.Checked = Not CheckBoxFacturaComoRecibo.Checked
@@ -95,10 +102,14 @@ Public Class FormImprimirDocumento
 
         If CheckBoxSinPrecios.Checked Then
             cImpresion.sinPrecios = True
+        Else
+            cImpresion.sinPrecios = False
         End If
 
         If CheckBoxSinLogo.Checked Then
             cImpresion.sinLogo = True
+        Else
+            cImpresion.sinLogo = False
         End If
 
         cImpresion.InicializarA4()
@@ -110,7 +121,7 @@ Public Class FormImprimirDocumento
     ''' </summary>
     Private Sub ButtonImpresionDirectaA5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonImpresionDirectaA5.Click
 
-        If cImpresion.entidad.TipoDoc = "F" Then
+        If tipoDocOriginal = "F" Then
             If String.IsNullOrEmpty(cImpresion.entidad.Factura) Then
                 If Not CheckBoxFacturaComoRecibo.Checked Then
                     CheckBoxFacturaComoRecibo.Checked = Not CheckBoxFacturaComoRecibo.Checked
@@ -127,10 +138,14 @@ Public Class FormImprimirDocumento
 
         If CheckBoxSinPrecios.Checked Then
             cImpresion.sinPrecios = True
+        Else
+            cImpresion.sinPrecios = False
         End If
 
         If CheckBoxSinLogo.Checked Then
             cImpresion.sinLogo = True
+        Else
+            cImpresion.sinLogo = False
         End If
 
         cImpresion.InicializarA5()
@@ -142,7 +157,7 @@ Public Class FormImprimirDocumento
     ''' </summary>
     Private Sub ButtonImpresionA5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonImpresionA5.Click
 
-        If cImpresion.entidad.TipoDoc = "F" Then
+        If tipoDocOriginal = "F" Then
             If String.IsNullOrEmpty(cImpresion.entidad.Factura) Then
                 If Not CheckBoxFacturaComoRecibo.Checked Then
                     CheckBoxFacturaComoRecibo.Checked = Not CheckBoxFacturaComoRecibo.Checked
@@ -159,10 +174,14 @@ Public Class FormImprimirDocumento
 
         If CheckBoxSinPrecios.Checked Then
             cImpresion.sinPrecios = True
+        Else
+            cImpresion.sinPrecios = False
         End If
 
         If CheckBoxSinLogo.Checked Then
             cImpresion.sinLogo = True
+        Else
+            cImpresion.sinLogo = False
         End If
 
         Dim ventana As New FormVisorDocumento
