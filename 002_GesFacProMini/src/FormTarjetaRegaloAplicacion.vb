@@ -99,6 +99,8 @@ Public Class FormTarjetaRegaloAplicacion
                 ' The label only shows the rounded balance. The checks use Tarjeta.Saldo.
                 LabelSaldoDisponible.Text = FormatNumber(Tarjeta.Saldo, gNumDecimales)
             Else 'LA TARJETA NO EXISTE
+                Tarjeta = New ClassEntidadTarjetaRegalo
+                LabelSaldoDisponible.Text = ""
                 Mensajin("LA TARJETA REGALO NO EXISTE", True)
             End If
         End With
