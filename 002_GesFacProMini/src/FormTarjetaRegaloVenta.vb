@@ -152,6 +152,7 @@ Public Class FormTarjetaRegaloVenta
                 ' Zero or a negative result from BorrarTarjeta counts as not deleted.
                 If cTarjeta.BorrarTarjeta <= 0 Then
                     MsgBox("No se ha podido eliminar la tarjeta regalo")
+                    e.Cancel = True
                     Exit Sub
                 End If
             Else
