@@ -122,7 +122,11 @@ Public Class FormVisorDocumento
 
         If Not String.IsNullOrEmpty(puestoImpresoraDocumentos) Then
             Try
-                CmbImpresoras.Text = puestoImpresoraDocumentos
+                If CmbImpresoras.Items.Contains(puestoImpresoraDocumentos) Then
+                    CmbImpresoras.Text = puestoImpresoraDocumentos
+                Else
+                    LabMsg.Text = "La impresora: " + puestoImpresoraDocumentos + " no existe."
+                End If
             Catch ex As Exception
                 LabMsg.Text = "La impresora: " + puestoImpresoraDocumentos + " no existe."
             End Try
