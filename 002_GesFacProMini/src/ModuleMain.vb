@@ -261,7 +261,9 @@ Public Module ModuleMain
                     logoGesFacProMini = My.Resources.logo_lanletec
                 Else
                     Using fs As New FileStream(elLogo, FileMode.Open, FileAccess.Read)
-                        logoGesFacProMini = Image.FromStream(fs)
+                        Using img As Image = Image.FromStream(fs)
+                            logoGesFacProMini = New Bitmap(img)
+                        End Using
                     End Using
                 End If
             End If
@@ -560,8 +562,8 @@ Public Module ModuleMain
         Try
             ' The log is appended to carpetaDatos. Each entry holds the station name, a tab, the
             ' time and the text, then a separator line.
+            misDatos = New StreamWriter(carpetaDatos + "ErroresCreaGestion.txt", True)
             Using misDatos
-                misDatos = New StreamWriter(carpetaDatos + "ErroresCreaGestion.txt", True)
                 misDatos.WriteLine(puestoNombre & vbTab & Now.ToString & ": " & DescripcionError & vbCrLf & "----------------------------------------------------")
                 misDatos.Close()
             End Using

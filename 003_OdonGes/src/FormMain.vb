@@ -382,7 +382,9 @@ Public Class FormMain
             PictureBoxLogo.Image = Nothing
         Else
             Using fs As New FileStream(nombreArchivoLogo, FileMode.Open, FileAccess.Read)
-                PictureBoxLogo.Image = Image.FromStream(fs)
+                Using img As Image = Image.FromStream(fs)
+                    PictureBoxLogo.Image = New Bitmap(img)
+                End Using
             End Using
         End If
 

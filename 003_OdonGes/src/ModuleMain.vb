@@ -494,10 +494,8 @@ Module ModuleMain
 
         Try
 
-            ' The Using captured sw while it was still Nothing, so the explicit Close below is
-            ' what closes the file.
+            sw = New System.IO.StreamWriter(carpetaDatos & "ErroresOdonges.txt", True)
             Using sw
-                sw = New System.IO.StreamWriter(carpetaDatos & "ErroresOdonges.txt", True)
                 sw.WriteLine(puestoNombre & vbTab & Now.ToString & ": " & DescripcionError & vbCrLf & "----------------------------------------------------")
                 sw.Close()
             End Using
