@@ -11,6 +11,7 @@ Public Class ClaseMensajeriaUDP
     Private ReadOnly mColores As New List(Of String) From {"Red", "Blue", "DarkOrange", "YellowGreen", "Coral", "Magenta", "Green", "DarkKhaki", "Crimson", "SteelBlue", "DarkViolet", "DarkSeaGreen", "Chocolate", "LightSeaGreen", "Tomato", "Olive"}
 
     Public Function RetornarMensajeriaPuestos() As Dictionary(Of String, PuestoMensajeria)
+        mensajeriaPuestos.Clear()
         ObtenerPuestos()
 
         Return mensajeriaPuestos
