@@ -403,12 +403,14 @@ Public Class ClaseSetup
                         Row.Item("COMENTARIO") = ""
                         Row.Item("TIPO") = Tipo
                         Row.Item("POR_DEFECTO") = ValorPorDefecto
+                        _tablaConfi_vertical.Rows.Add(Row)
+                        Row.AcceptChanges()
                         Return ValorPorDefecto
                     End If
                 End If
                 Return String.Empty
             Else
-                Return Row.Item("VALOR1")
+                Return Row.Item("VALOR1").ToString
             End If
         End Get
     End Property
@@ -442,11 +444,12 @@ Public Class ClaseSetup
             ' The slot is claimed by writing this computer's name and IP over 'LIBRE'.
             comandoSql = "UPDATE CONFI_HORIZONTAL " _
                 + "SET NombrePC=@p1,IP=@p2 " _
-                + "WHERE Estacion=@p3"
+                + "WHERE Estacion=@p3 AND NombrePC=@p4"
             listaParametros = New Dictionary(Of String, Object)
             listaParametros.Add("@p1", My.Computer.Name)
             listaParametros.Add("@p2", miIP)
             listaParametros.Add("@p3", NumLibre)
+            listaParametros.Add("@p4", "LIBRE")
             respComando = EjecutarComando(ccMain, comandoSql, listaParametros, False)
 
             If respComando < 1 Then
