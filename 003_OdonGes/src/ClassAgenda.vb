@@ -104,10 +104,11 @@ Public Class ClassAgenda
                     If estadoHora = "No disponible" Then
                         ' Rows come sorted by Hora, so the first "No disponible" row is the
                         ' earliest. Every later one overwrites ultimaHora, including rows in a
-                        ' second blocked run. With a single blocked row, ultimaHora is not set by
-                        ' this call.
+                        ' second blocked run. With a single blocked row, ultimaHora equals
+                        ' primeraHora.
                         If huecosOcupadosDiaIntervaloNoDisponible = False Then
                             primeraHoraIntervaloNoDisponible = drHora.Item("Hora")
+                            ultimaHoraIntervaloNoDisponible = drHora.Item("Hora")
                             huecosOcupadosDiaIntervaloNoDisponible = True
                         Else
                             ultimaHoraIntervaloNoDisponible = drHora.Item("Hora")
@@ -402,7 +403,7 @@ Public Class ClassAgenda
         'NOS DEVUELVE LA COMPROBACION DE SI EXISTE O NO EL DIA DE AGENDA EN LA BASE DE DATOS
         drRegistro = ObtenerRegistro(ccMain, comandoSql, listaParametros)
 
-        ' When no row exists, agendaDiaId and the ad* fields keep whatever they held.
+        ' When no row exists, agendaDiaId and the day settings are reset to their defaults.
         ' GrabarNotaAgenda and BloqueaAgenda insert only when agendaDiaId is 0.
         If Not drRegistro Is Nothing Then
             agendaDiaId = drRegistro("Id")
@@ -414,6 +415,13 @@ Public Class ClassAgenda
             adPlantillaIntervalo = drRegistro("PlantillaIntervalo")
             Return True
         Else
+            agendaDiaId = 0
+            adBloqueada = False
+            adObservaciones = ""
+            adPlantilla = False
+            adPlantillaDesde = ""
+            adPlantillaHasta = ""
+            adPlantillaIntervalo = 0
             Return False
         End If
 

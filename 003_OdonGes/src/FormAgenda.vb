@@ -117,7 +117,7 @@ Public Class FormAgenda
         horaInicio = filas.First.Item1
         horaFinal = filas.Last.Item1
 
-        ' With a single blocked hour ObtenerPlantilla leaves the last one unset: the band is that hour.
+        ' With a single blocked hour ObtenerPlantilla gives it as first and last: the band is that hour.
         minutosNoDisponibles = 0
         If agenda.primeraHoraIntervaloNoDisponible <> Nothing Then
             If agenda.ultimaHoraIntervaloNoDisponible < agenda.primeraHoraIntervaloNoDisponible Then agenda.ultimaHoraIntervaloNoDisponible = agenda.primeraHoraIntervaloNoDisponible
