@@ -214,7 +214,7 @@ Public Class ClassUsuario
             .Add("@Iniciales", eUsuario.Iniciales)
         End With
         respEscalar = EjecutarEscalar(ccMain, comandoSql, listaParametros)
-        If respEscalar IsNot Nothing Then
+        If respEscalar IsNot Nothing AndAlso IsNumeric(respEscalar) Then
             If CInt(respEscalar) = 0 Then
                 res = False
             End If
@@ -233,7 +233,7 @@ Public Class ClassUsuario
         listaParametros.Add("@p1", True)
         listaParametros.Add("@p2", idEvitar)
         respEscalar = EjecutarEscalar(ccMain, comandoSql, listaParametros)
-        If respEscalar IsNot Nothing Then
+        If respEscalar IsNot Nothing AndAlso IsNumeric(respEscalar) Then
             If CInt(respEscalar) > 0 Then
                 Return True
             End If
