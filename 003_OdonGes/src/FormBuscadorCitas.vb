@@ -77,7 +77,7 @@ Public Class FormBuscadorCitas
             Else
                 ' Passing only the date means all of today's appointments count as upcoming,
                 ' whatever their time.
-                claseBD.listaParametros.Add("@P_Fecha", Now.ToShortDateString)
+                claseBD.listaParametros.Add("@P_Fecha", Now.Date)
             End If
 
             If String.IsNullOrEmpty(cadena) Then
@@ -91,6 +91,8 @@ Public Class FormBuscadorCitas
 
             ' If the query throws, this line is skipped and the grid keeps its previous results.
             Dgv.DataSource = claseBD.tResp
+            ' A new table regenerates the columns, so FormatearGrid formats them again.
+            gridFormateada = False
 
         Catch ex As Exception
             MsgBox("SE HA PRODUCIDO UN ERROR AL LOCALIZAR LAS CITAS EN LA BASE DE DATOS", MsgBoxStyle.Critical)
@@ -107,11 +109,11 @@ Public Class FormBuscadorCitas
     End Sub
 
     ''' <summary>
-    ''' Runs only once, and only after BuscarRegistros has bound data, because the columns it names
+    ''' Runs after each binding, and only once BuscarRegistros has bound data, because the columns it names
     ''' exist only after binding.
     ''' </summary>
     Private Sub FormatearGrid()
-        If Not gridFormateada Then
+        If Not gridFormateada AndAlso Dgv.Columns.Count > 0 Then
             Dgv.Columns("cp").Visible = False
             Dgv.Columns("TitularId").Visible = False
             Dgv.Columns("HoraI").Width = 50
