@@ -45,6 +45,7 @@ Public Class FormCalendario
         If Not IsNothing(BotonAnt) Then
             If BotonAnt.Equals(BotonPulsado) Then
                 BtnAceptar.PerformClick()
+                Exit Sub
             End If
         End If
 
@@ -119,9 +120,10 @@ Public Class FormCalendario
                 Dim rectangulo2 As New Rectangle(AnchuraGrafica - AnchuraBarra - 1, PosicionBarraOcupados + 1, AnchuraBarra, TamañoGrafica - PosicionBarraOcupados)
                 e.Graphics.FillRectangle(Brushes.Red, rectangulo2)
 
-                Dim fnt As Font = New Font("arial", 8)
-                e.Graphics.DrawString(NumHuecosOcupados.ToString, fnt, Brushes.DarkRed, 1, AnchuraGrafica - 14)
-                e.Graphics.DrawString(NumHuecosLibres.ToString, fnt, Brushes.Green, 1, 0)
+                Using fnt As Font = New Font("arial", 8)
+                    e.Graphics.DrawString(NumHuecosOcupados.ToString, fnt, Brushes.DarkRed, 1, AnchuraGrafica - 14)
+                    e.Graphics.DrawString(NumHuecosLibres.ToString, fnt, Brushes.Green, 1, 0)
+                End Using
 
             End If
 
@@ -171,6 +173,7 @@ Public Class FormCalendario
             Parametros.Add("@p3", fechaEntrada)
             Parametros.Add("@p4", fechaSalida)
             tFestivos = BDm.EjecutarConsulta(Nothing, sqlStr, Nothing, Parametros, False, False)
+            tFestivos.PrimaryKey = New DataColumn() {tFestivos.Columns("Fecha")}
         End If
 
         Me.Cursor = Cursors.Default
@@ -490,7 +493,7 @@ Public Class FormCalendario
 
         Dim TitularSelec As KeyValuePair(Of Integer, String) = DirectCast(ComboBoxMedicos.SelectedItem, KeyValuePair(Of Integer, String))
 
-        par.Add("@OperarioId", TitularSelec.Key)
+        par.Add("@pOperarioId", TitularSelec.Key)
 
         par.Add("@pFecha1", fechaEntrada)
         par.Add("@pFecha2", fechaSalida)
