@@ -187,6 +187,7 @@ Public Class FormCita
             ' the same.
             hayCambios = True ' Para detectar los cambios antes de salir
         End If
+        formN.Dispose()
     End Sub
 #End Region
 
