@@ -262,8 +262,8 @@ Public Class FormConTxtDetalle
             ' and is still saved as a relation.
             If posicionParametro > 0 Then
                 If posicionParametro > 1 Then
-                    ' hay que tener en cuenta el salto de línea
-                    TextBoxContenido.Text = TextBoxContenido.Text.Remove(posicionParametro - 2, parametroMostrar.Length + 1)
+                    ' InStr devuelve la posición en base uno
+                    TextBoxContenido.Text = TextBoxContenido.Text.Remove(posicionParametro - 1, parametroMostrar.Length)
                 Else
                     TextBoxContenido.Text = TextBoxContenido.Text.Remove(0, parametroMostrar.Length)
                 End If
