@@ -78,7 +78,7 @@ Public Class FormConsentimientosTxt
         End Using
         ' Formatting runs only on the first load and needs the ID, TITULO and CONTENIDO columns
         ' returned by the query above.
-        If Not gridFormateada Then
+        If Not gridFormateada AndAlso Dgv.DataSource IsNot Nothing Then
             FormateaGrid()
         End If
     End Sub
