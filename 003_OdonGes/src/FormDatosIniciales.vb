@@ -141,10 +141,10 @@ Public Class FormDatosIniciales
 
                 Dim encoding As New System.Text.UTF8Encoding()
 
-                postData = "aplicacion=" & appId & "&nombre=" & TexEmpresa.Text & "&telefono=" & TexTelefono.Text _
-                    & "&nif=" & TexCIF.Text & "&correoe=" & TexCorreoE.Text & "&direccion=" & TexDireccion.Text _
-                    & "&cp=" & TexCP.Text & "&localidad=" & TexLocalidad.Text & "&provincia=" & TexProvincia.Text _
-                    & "&personacontacto=" & TexContacto.Text
+                postData = "aplicacion=" & appId & "&nombre=" & Uri.EscapeDataString(TexEmpresa.Text) & "&telefono=" & Uri.EscapeDataString(TexTelefono.Text) _
+                    & "&nif=" & Uri.EscapeDataString(TexCIF.Text) & "&correoe=" & Uri.EscapeDataString(TexCorreoE.Text) & "&direccion=" & Uri.EscapeDataString(TexDireccion.Text) _
+                    & "&cp=" & Uri.EscapeDataString(TexCP.Text) & "&localidad=" & Uri.EscapeDataString(TexLocalidad.Text) & "&provincia=" & Uri.EscapeDataString(TexProvincia.Text) _
+                    & "&personacontacto=" & Uri.EscapeDataString(TexContacto.Text)
                 Dim byteArray As Byte() = encoding.GetBytes(postData)
                 ' Write the data to the request stream.
                 dataStream.Write(byteArray, 0, byteArray.Length)
