@@ -321,9 +321,11 @@ Public Class FormEstadosCita
                         If claseBD.respComando = 0 Then CancelarDetalle() : Exit Sub
 
                         'Y ya puedo actualizar mis datos con la nueva posición
-                        claseBD.comandoSql = "UPDATE ESTADOS_LEYENDAS SET Numero=@P_Temporal WHERE Id=@P_Id"
+                        claseBD.comandoSql = "UPDATE ESTADOS_LEYENDAS SET Numero=@P_Temporal,Leyenda=@P_Leyenda,Color=@P_Color WHERE Id=@P_Id"
                         claseBD.listaParametros = New Dictionary(Of String, Object)
                         claseBD.listaParametros.Add("@P_Temporal", CInt(ComboBoxOrden.SelectedItem))
+                        claseBD.listaParametros.Add("@P_Leyenda", TextBoxLeyenda.Text)
+                        claseBD.listaParametros.Add("@P_Color", CInt(LabelGrupoColorCodigo.Text))
                         claseBD.listaParametros.Add("@P_Id", estadoLeyendaId)
                         claseBD.respComando = claseBD.EjecutarComandoConTrasaccion(claseBD.comandoSql, False, claseBD.listaParametros, False, True, True, True, False)
                         If claseBD.respComando = 0 Then CancelarDetalle() : Exit Sub
