@@ -68,6 +68,8 @@ Public Class FormFase4SF
         eClass.tResp = eClass.EjecutarConsulta(Nothing, eClass.comandoSql, Nothing, eClass.listaParametros, False, False)
         If eClass.tResp IsNot Nothing Then
             Dgv.DataSource = eClass.tResp
+            ' A new data source regenerates the columns, so formatting runs again after each load.
+            gridFormateada = False
             If eClass.tResp.Rows.Count = 0 Then
                 Mensajin("NO SE HAN ENCONTRADO REGISTROS", False)
             Else
@@ -112,7 +114,7 @@ Public Class FormFase4SF
         IniciarSeleccionPaciente()
     End Sub
     Private Sub IniciarSeleccionPaciente()
-        Dim ePacientes As New FormPacientes
+        Using ePacientes As New FormPacientes
         ePacientes.modoCaptura = True
         ePacientes.ShowDialog()
         ' Epaciente is Nothing when the dialog closes without a choice. In that case the current
@@ -124,6 +126,7 @@ Public Class FormFase4SF
             CargarDatos()
             Cursor = Cursors.Default
         End If
+        End Using
     End Sub
     Private Sub LabelPaciente_Click(sender As System.Object, e As System.EventArgs) Handles LabelPaciente.Click
         IniciarSeleccionPaciente()
