@@ -213,6 +213,7 @@ Public Class FormGesDocDetalle
                 Else
                     'Cogemos el id
                     Id = cBD.respComando
+                    Me.Extension = ext
 
                     'Obligamos actualizar el listado cuando se cierre el formulario
                     Me.actualizarDocumentos = True
@@ -238,7 +239,7 @@ Public Class FormGesDocDetalle
                 cBD.listaParametros = New Dictionary(Of String, Object)()
                 cBD.listaParametros.Add("@p1", kvp.Key)
                 cBD.listaParametros.Add("@p2", Me.TextBoxNota.Text)
-                cBD.listaParametros.Add("@p3", ext)
+                cBD.listaParametros.Add("@p3", If(String.IsNullOrEmpty(rutaFichero), Me.Extension, ext))
                 cBD.listaParametros.Add("@p4", Id)
 
                 cBD.respComando = cBD.EjecutarComando(ccMain, cBD.comandoSql, cBD.listaParametros, False)
@@ -271,18 +272,19 @@ Public Class FormGesDocDetalle
 
                         If error_ Then
 
-                            'Eliminamos el registro
-                            cBD.comandoSql = "DELETE * FROM GESTION_DOCUMENTAL WHERE Id=@p1"
+                            'Restauramos la extensión anterior del registro
+                            cBD.comandoSql = "UPDATE GESTION_DOCUMENTAL SET Extension=@p1 WHERE Id=@p2"
 
                             cBD.listaParametros = New Dictionary(Of String, Object)()
-                            cBD.listaParametros.Add("@p1", cBD.respComando)
+                            cBD.listaParametros.Add("@p1", Me.Extension)
+                            cBD.listaParametros.Add("@p2", Id)
 
                             cBD.respComando = cBD.EjecutarComando(ccMain, cBD.comandoSql, cBD.listaParametros, False)
 
                             'No hacemos nada más
                         Else
-                            'Cogemos el id
-                            Id = cBD.respComando
+                            'Guardamos la extensión
+                            Me.Extension = ext
 
                             'Obligamos actualizar el listado cuando se cierre el formulario
                             Me.actualizarDocumentos = True
@@ -345,11 +347,10 @@ Public Class FormGesDocDetalle
                 Dim formTipo As New FormGestionDocumental
 
                 'Form que se muestra en el maestro
-                Dim form As Form = My.Forms.FormMain.MdiChildren.FirstOrDefault(Function(x) x.GetType() Is formTipo.GetType())
+                Dim form As Form = My.Forms.FormMain.MdiChildren.FirstOrDefault(Function(x) x.GetType() Is formTipo.GetType() AndAlso x.Name = "FormGD" & Me.PacienteId.ToString)
 
                 If form IsNot Nothing Then
-                    ' The name check keeps another patient's list from being reloaded. If the
-                    ' first match belongs to another patient, no reload happens.
+                    ' The name check keeps another patient's list from being reloaded.
                     If form.Name = "FormGD" & Me.PacienteId.ToString Then
                         Dim formGestDoc As FormGestionDocumental = form
                         formGestDoc.RecargarDatos()

@@ -179,6 +179,7 @@ Public Class FormGestionDocumental
                     .PacienteNombre = pacienteNombre
                     .TipoId = CInt(filaActual.Cells("TipoId").Value)
                     .Nota = CStr(filaActual.Cells("Nota").Value)
+                    .Extension = CStr(filaActual.Cells("Extension").Value)
                     ' Example: patient "Ana Ruiz", id 12, record 7 gives "doc_AnaRuiz_12_7". Only
                     ' spaces are removed, and this must match the stored file name used in
                     ' ButtonVer_Click.
