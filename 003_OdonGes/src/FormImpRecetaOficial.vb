@@ -150,6 +150,7 @@ Public Class FormImpRecetaOficial
         If Not UsuarioApp.RecetatorEnPrograma Then rutaRecetatorTitular = rutaRecetator
         rutasObtenidas = True
 FinObtencionRutas:
+        If rutaRecetator = "CANCELAR" Then rutaRecetator = ""
     End Sub
 
     Private Sub BtnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnImprimir.Click
@@ -175,9 +176,9 @@ FinObtencionRutas:
         sw.WriteLine("<?xml version=" & """" & "1.0" & """" & "?>")
         sw.WriteLine("<" & "documento" & ">")
         sw.WriteLine("<paciente>")
-        sw.WriteLine("<nombrepaciente>" & Me.TexNombre.Text & "</nombrepaciente>")
-        sw.WriteLine("<nacimiento>" & Me.TexNacimiento.Text & "</nacimiento>")
-        sw.WriteLine("<nifpaciente>" & Me.TexNIF.Text & "</nifpaciente>")
+        sw.WriteLine("<nombrepaciente>" & System.Security.SecurityElement.Escape(Me.TexNombre.Text) & "</nombrepaciente>")
+        sw.WriteLine("<nacimiento>" & System.Security.SecurityElement.Escape(Me.TexNacimiento.Text) & "</nacimiento>")
+        sw.WriteLine("<nifpaciente>" & System.Security.SecurityElement.Escape(Me.TexNIF.Text) & "</nifpaciente>")
         sw.WriteLine("</paciente>")
         sw.WriteLine("<nombreimpresorarecetas>" & nombreImpresora & "</nombreimpresorarecetas>")
         For Each row As DataGridViewRow In DGV.Rows
@@ -185,21 +186,21 @@ FinObtencionRutas:
             ' cells that are DBNull still produce an empty element through ToString.
             If Not row.Cells("medicamento").Value Is Nothing AndAlso Not String.IsNullOrEmpty(row.Cells("medicamento").Value.ToString) Then
                 sw.WriteLine("<medicamento>")
-                sw.WriteLine("<nombremedicamento>" & row.Cells("Medicamento").Value.ToString & "</nombremedicamento>")
+                sw.WriteLine("<nombremedicamento>" & System.Security.SecurityElement.Escape(row.Cells("Medicamento").Value.ToString) & "</nombremedicamento>")
                 If Not row.Cells("Nº envases").Value Is Nothing Then
-                    sw.WriteLine("<numeroenvases>" & CStr(row.Cells("Nº envases").Value.ToString) & "</numeroenvases>")
+                    sw.WriteLine("<numeroenvases>" & System.Security.SecurityElement.Escape(CStr(row.Cells("Nº envases").Value.ToString)) & "</numeroenvases>")
                 End If
                 If Not row.Cells("Duración Tratamiento").Value Is Nothing Then
-                    sw.WriteLine("<duraciontratamiento>" & row.Cells("Duración Tratamiento").Value.ToString & "</duraciontratamiento>")
+                    sw.WriteLine("<duraciontratamiento>" & System.Security.SecurityElement.Escape(row.Cells("Duración Tratamiento").Value.ToString) & "</duraciontratamiento>")
                 End If
                 If Not row.Cells("Posología").Value Is Nothing Then
-                    sw.WriteLine("<psologia>" & row.Cells("Posología").Value.ToString & "</psologia>")
+                    sw.WriteLine("<psologia>" & System.Security.SecurityElement.Escape(row.Cells("Posología").Value.ToString) & "</psologia>")
                 End If
                 If Not row.Cells("Unidades").Value Is Nothing Then
-                    sw.WriteLine("<unidades>" & row.Cells("Unidades").Value.ToString & "</unidades>")
+                    sw.WriteLine("<unidades>" & System.Security.SecurityElement.Escape(row.Cells("Unidades").Value.ToString) & "</unidades>")
                 End If
                 If Not row.Cells("Pauta").Value Is Nothing Then
-                    sw.WriteLine("<pauta>" & row.Cells("Pauta").Value.ToString & "</pauta>")
+                    sw.WriteLine("<pauta>" & System.Security.SecurityElement.Escape(row.Cells("Pauta").Value.ToString) & "</pauta>")
                 End If
                 ' When the grid is bound to a DataTable, empty cells hold DBNull rather than
                 ' Nothing. CStr(Nothing) also gives an empty string, so both cases yield an empty
@@ -207,24 +208,24 @@ FinObtencionRutas:
                 If IsDBNull(row.Cells("Fecha prescripción").Value) Then
                     sw.WriteLine("<fechaprescripcion></fechaprescripcion>")
                 Else
-                    sw.WriteLine("<fechaprescripcion>" & CStr(row.Cells("Fecha prescripción").Value) & "</fechaprescripcion>")
+                    sw.WriteLine("<fechaprescripcion>" & System.Security.SecurityElement.Escape(CStr(row.Cells("Fecha prescripción").Value)) & "</fechaprescripcion>")
                 End If
                 If Not row.Cells("Orden dispensación").Value Is Nothing Then
-                    sw.WriteLine("<numerodeordendedispensacion>" & row.Cells("Orden dispensación").Value.ToString & "</numerodeordendedispensacion>")
+                    sw.WriteLine("<numerodeordendedispensacion>" & System.Security.SecurityElement.Escape(row.Cells("Orden dispensación").Value.ToString) & "</numerodeordendedispensacion>")
                 End If
                 If IsDBNull(row.Cells("Fecha prevista dispensación").Value) Then
                     sw.WriteLine("<fechaprevistadispensacion></fechaprevistadispensacion>")
                 Else
-                    sw.WriteLine("<fechaprevistadispensacion>" & CStr(row.Cells("Fecha prevista dispensación").Value) & "</fechaprevistadispensacion>")
+                    sw.WriteLine("<fechaprevistadispensacion>" & System.Security.SecurityElement.Escape(CStr(row.Cells("Fecha prevista dispensación").Value)) & "</fechaprevistadispensacion>")
                 End If
                 If Not row.Cells("Informacion al farmaceutico").Value Is Nothing Then
-                    sw.WriteLine("<informacionalfarmaceutico>" & row.Cells("Informacion al farmaceutico").Value.ToString & "</informacionalfarmaceutico>")
+                    sw.WriteLine("<informacionalfarmaceutico>" & System.Security.SecurityElement.Escape(row.Cells("Informacion al farmaceutico").Value.ToString) & "</informacionalfarmaceutico>")
                 End If
                 If Not row.Cells("Instrucciones al paciente").Value Is Nothing Then
-                    sw.WriteLine("<instruccionesalpaciente>" & row.Cells("Instrucciones al paciente").Value.ToString & "</instruccionesalpaciente>")
+                    sw.WriteLine("<instruccionesalpaciente>" & System.Security.SecurityElement.Escape(row.Cells("Instrucciones al paciente").Value.ToString) & "</instruccionesalpaciente>")
                 End If
                 If Not row.Cells("Diagnóstico").Value Is Nothing Then
-                    sw.WriteLine("<diagnostico>" & row.Cells("Diagnóstico").Value.ToString & "</diagnostico>")
+                    sw.WriteLine("<diagnostico>" & System.Security.SecurityElement.Escape(row.Cells("Diagnóstico").Value.ToString) & "</diagnostico>")
                 End If
                 sw.WriteLine("</medicamento>")
             End If
