@@ -105,14 +105,12 @@ Public Class FormImportarCrea
                                     Dim pApellidos As String = ""
                                     Dim pNombre As String = ""
 
-                                    ' If a field here fails to convert, for example CStr on a
-                                    ' DBNull, the message is shown and the row is still added
-                                    ' below with only the fields set before the failure. A failure
+                                    ' A null text field is read as an empty string. A failure
                                     ' on NombreRazon, read outside this Try, ends the whole load
                                     ' through the outer handler instead.
                                     Try
                                         With c.EntidadPaciente
-                                            .PacienteNif = CStr(dr.Item("Nif"))
+                                            .PacienteNif = dr.Item("Nif").ToString
                                             If opcion = "NOMBRE_APELLIDOS" Then
                                                 Select Case numPartes
                                                     Case 0
@@ -179,13 +177,13 @@ Public Class FormImportarCrea
                                             End If
                                             .PacienteApellidos = pApellidos
                                             .PacienteNombre = pNombre
-                                            .PacienteDireccion = Mid(CStr(dr.Item("Direccion")), 1, 45)
-                                            .PacienteCpostal = CStr(dr.Item("Postal"))
-                                            .PacienteLocalidad = CStr(dr.Item("Localidad"))
-                                            .PacienteProvincia = Mid(CStr(dr.Item("Provincia")), 1, 25)
-                                            .PacienteTelefono = CStr(dr.Item("Telefono"))
-                                            .PacienteMovil = CStr(dr.Item("Movil"))
-                                            .PacienteCorreoE = CStr(dr.Item("Correo"))
+                                            .PacienteDireccion = Mid(dr.Item("Direccion").ToString, 1, 45)
+                                            .PacienteCpostal = dr.Item("Postal").ToString
+                                            .PacienteLocalidad = dr.Item("Localidad").ToString
+                                            .PacienteProvincia = Mid(dr.Item("Provincia").ToString, 1, 25)
+                                            .PacienteTelefono = dr.Item("Telefono").ToString
+                                            .PacienteMovil = dr.Item("Movil").ToString
+                                            .PacienteCorreoE = dr.Item("Correo").ToString
                                             ' Birth date and gender are fixed placeholders for
                                             ' every customer. The review message asks staff to
                                             ' correct them in the grid before importing.
@@ -312,6 +310,7 @@ Public Class FormImportarCrea
 
                 If ob.respComando <= 0 Then
                     Me.Cursor = Cursors.Default
+                    Button1.Enabled = True
                     MsgBox("No se ha podido resetear el fichero de pacientes")
                     Exit Sub
                 End If
@@ -446,6 +445,7 @@ Public Class FormImportarCrea
             End If
 
         Catch ex As Exception
+            Button1.Enabled = True
             MsgBox(ex.Message)
         End Try
 
