@@ -111,8 +111,8 @@ Public Class FormListadoCitas
             _c.listaParametros.Add("@pTitularId", _titular.Key)
         End If
         ' Sorting by TitularId first keeps each practitioner's appointments together when listing
-        ' all.
-        _c.comandoSql += " ORDER BY TitularId,HoraI"
+        ' all; Fecha before HoraI keeps the days of a range in order.
+        _c.comandoSql += " ORDER BY TitularId,Fecha,HoraI"
 
         _c.tResp = New DataTable
         ' Binding an empty table first clears the previous results, so a failed or empty query
