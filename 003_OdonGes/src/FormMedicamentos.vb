@@ -162,6 +162,9 @@ Public Class FormMedicamentos
                 ' while the grid keeps its old data.
                 resp = True
                 Dgv.DataSource = claseBD.tResp
+                ' A new data source regenerates the columns, so formatting runs again after each load.
+                gridFormateada = False
+                listaFilaSeleccionadas.Clear()
                 LabelNumRegistros.Text = "Nº Registros: " & claseBD.tResp.Rows.Count.ToString
             Else
                 'ponemos nª registros a 0
