@@ -78,7 +78,8 @@ Public Class FormNana
         bd.tResp = bd.EjecutarConsulta(Nothing, bd.comandoSql, Nothing, bd.listaParametros, False, False)
         If bd.tResp IsNot Nothing Then
             Dgv.DataSource = bd.tResp
-            ' Column formatting runs only on the first load that returns a table.
+            ' A new data source regenerates the columns, so formatting runs again after each load.
+            gridFormateada = False
             If Not gridFormateada Then
                 FormatearGrid()
             End If
