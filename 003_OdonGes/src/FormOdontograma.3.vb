@@ -128,7 +128,7 @@ Partial Public Class FormOdontograma
                     ' Only the first of the guardian's four alerts is shown here, as the
                     ' administrative alert.
                     If Not String.IsNullOrEmpty(tutorAlertas(1)) Then
-                        MessageBox.Show(String.Format("El tutor del paciente menor {0}, tiene la siguiente alerta administrativa." & vbNewLine & tutorAlertas(1), Paciente), "ALERTA TITULAR FACTURA", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        MessageBox.Show(String.Format("El tutor del paciente menor {0}, tiene la siguiente alerta administrativa." & vbNewLine & "{1}", Paciente, tutorAlertas(1)), "ALERTA TITULAR FACTURA", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
                 Else
                     Cursor = Cursors.Default
@@ -248,18 +248,20 @@ Partial Public Class FormOdontograma
                     If ffa.cFactura.entidad.Id > 0 Then
                         'para saber si los tratamientos se facturaron
                         Dim drLinea As DataRow = Nothing
-                        ' Setting a primary key on Codigo is what lets Rows.Find look up invoice
-                        ' lines by treatment code. If the invoice holds the same code twice,
-                        ' setting the key throws, and the Catch below reports and logs it. Two
-                        ' marked treatments with the same code both match the one invoice line.
-                        Dim columnasPk(0) As DataColumn
-                        columnasPk(0) = ffa.cFactura.entidad.LineasDocumento.Columns("Codigo")
-                        ffa.cFactura.entidad.LineasDocumento.PrimaryKey = columnasPk
+                        ' Invoice lines are matched to treatments by code. The invoice may hold the
+                        ' same code twice, when repeated items are not grouped. Two marked treatments
+                        ' with the same code both match one invoice line with that code.
                         ' A treatment counts as invoiced only if its code is still among the
                         ' invoice lines after the dialog closes. Lines the user removed there stay
                         ' unmarked and can be invoiced later.
                         For Each drTratamiento As DataRow In tlineas.Rows
-                            drLinea = ffa.cFactura.entidad.LineasDocumento.Rows.Find(drTratamiento("codigo"))
+                            drLinea = Nothing
+                            For Each drDoc As DataRow In ffa.cFactura.entidad.LineasDocumento.Rows
+                                If drDoc.RowState <> DataRowState.Deleted AndAlso drDoc("Codigo").ToString = drTratamiento("codigo").ToString Then
+                                    drLinea = drDoc
+                                    Exit For
+                                End If
+                            Next
                             If drLinea IsNot Nothing Then
                                 drTratamiento("facturado") = True
                             End If
