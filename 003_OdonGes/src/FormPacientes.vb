@@ -628,6 +628,7 @@ Public Class FormPacientes
 
                 Me.Close()
             End If
+            fichaPaciente.Dispose()
         Else
             'Abrimos Ficha paciente
             fichaPaciente.MdiParent = FormMain
@@ -652,12 +653,12 @@ Public Class FormPacientes
                 .PacienteCp = CInt(Dgv.CurrentRow.Cells("cp").Value)
                 .PacienteNombre = CStr(Dgv.CurrentRow.Cells("Nombre").Value)
                 .PacienteApellidos = CStr(Dgv.CurrentRow.Cells("Apellidos").Value)
-                .PacienteTelefono = CStr(Dgv.CurrentRow.Cells("Telefono").Value)
-                .PacienteMovil = CStr(Dgv.CurrentRow.Cells("Movil").Value)
-                .PacienteAseguradoraId = CInt(Dgv.CurrentRow.Cells("AseguradoraId").Value)
+                .PacienteTelefono = Convert.ToString(Dgv.CurrentRow.Cells("Telefono").Value)
+                .PacienteMovil = Convert.ToString(Dgv.CurrentRow.Cells("Movil").Value)
+                If Not IsDBNull(Dgv.CurrentRow.Cells("AseguradoraId").Value) Then .PacienteAseguradoraId = CInt(Dgv.CurrentRow.Cells("AseguradoraId").Value)
                 .PacienteMedicoId = CInt(Dgv.CurrentRow.Cells("MedicoId").Value)
-                .PacienteAleta1 = CStr(Dgv.CurrentRow.Cells("Alerta1").Value)
-                .PacienteTutorId = CInt(Dgv.CurrentRow.Cells("TutorId").Value)
+                .PacienteAleta1 = Convert.ToString(Dgv.CurrentRow.Cells("Alerta1").Value)
+                If Not IsDBNull(Dgv.CurrentRow.Cells("TutorId").Value) Then .PacienteTutorId = CInt(Dgv.CurrentRow.Cells("TutorId").Value)
             End With
 
             ' The alert is shown before closing so it appears before the appointment is captured.
