@@ -161,6 +161,8 @@ Public Class FormPlantillaAgenda
         'Para establecer el color de fondo de la celda "Estado"
         Dim estado As String = ""
 
+        hayIntervaloNoDispobible = False
+
         ' También para poner el "Tag" en caso de que esté destacada
         For Each dgvRow As DataGridViewRow In DgvPlantilla.Rows
 
