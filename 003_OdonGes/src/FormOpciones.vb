@@ -220,10 +220,12 @@ Public Class FormOpciones
 
         Tabla = claseBD.EjecutarConsulta(Nothing, comandoSql, Nothing, listaParametros, False, False)
         DGV.DataSource = Tabla
+        ' A new table regenerates the columns, so they are formatted after each binding.
+        gridFormateada = False
 
-        ' The grid is formatted only once, and FormateaGrid looks up the columns "ID" and
-        ' "Descripcion" by name, so both SELECTs must keep returning those column names.
-        If Not gridFormateada Then
+        ' FormateaGrid looks up the columns "ID" and "Descripcion" by name, so both SELECTs must
+        ' keep returning those column names.
+        If Not gridFormateada AndAlso Tabla IsNot Nothing Then
             FormateaGrid()
         End If
     End Sub

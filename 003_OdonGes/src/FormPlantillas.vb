@@ -43,7 +43,9 @@ Public Class FormPlantillas
         Dim tabla As New DataTable
         tabla = claseBD.ObtenerTabla(ccMain, "V_PLANTILLAS", False, False, "")
         DgvPlantillas.DataSource = tabla
-        ' The view must contain an Id column, which is hidden only once per form instance.
+        ' Binding a new table regenerates the columns, so the grid needs formatting again.
+        gridFormateada = False
+        ' The view must contain an Id column, which is hidden again after each binding.
         If Not gridFormateada Then
             FormatearGrid()
         End If
