@@ -181,6 +181,7 @@ Public Class FormReceta
         Dim puntosPorMilimetroImpresora As Single = anchuraLetra / AnchuraLetraEnmm
         PosicionX = PosicionX * puntosPorMilimetroImpresora
         PosicionY = PosicionY * puntosPorMilimetroImpresora
+        Anchura = Anchura * 0.254F * puntosPorMilimetroImpresora
 
         ' Each CRLF starts a new line, so empty paragraphs still take one line height.
         Dim parrafo() As String = Split(Texto, vbCrLf)
@@ -211,7 +212,7 @@ Public Class FormReceta
         Next
 
         ' The date and prescriber lines drawn after this call are positioned from this value.
-        localPuestoYrecetasNombre += CInt(PosicionY / puntosPorMilimetroImpresora)
+        localPuestoYrecetasNombre = CInt((PosicionY + incrementoY * alturaLetra) / puntosPorMilimetroImpresora)
     End Sub
 
     ''' <summary>
@@ -337,7 +338,7 @@ Public Class FormReceta
                     If String.IsNullOrEmpty(viaNombreMedicamento) Then
                         viaNombreMedicamento = itemMedicamento.Cells("Nombre Comercial").Value.ToString & ": " & itemMedicamento.Cells("Modo de Empleo").Value.ToString
                     Else
-                        viaNombreMedicamento = vbCrLf & itemMedicamento.Cells("Nombre Comercial").Value.ToString & ": " & itemMedicamento.Cells("Modo de Empleo").Value.ToString
+                        viaNombreMedicamento = itemMedicamento.Cells("Nombre Comercial").Value.ToString & ": " & itemMedicamento.Cells("Modo de Empleo").Value.ToString
                     End If
                     If TextBox1.Text.Length = 0 Then
                         TextBox1.Text = viaNombreMedicamento
@@ -348,7 +349,7 @@ Public Class FormReceta
                     If String.IsNullOrEmpty(nombreMedicamento) Then
                         nombreMedicamento = itemMedicamento.Cells("Nombre Comercial").Value.ToString
                     Else
-                        nombreMedicamento = vbCrLf & itemMedicamento.Cells("Nombre Comercial").Value.ToString
+                        nombreMedicamento = itemMedicamento.Cells("Nombre Comercial").Value.ToString
                     End If
                     If TextBox1.Text.Length = 0 Then
                         TextBox1.Text = nombreMedicamento
@@ -435,7 +436,9 @@ Public Class FormReceta
     Private Sub BtnImprimir_Paint(sender As Object, e As PaintEventArgs) Handles BtnImprimir.Paint
 
         ' Draws the key hint; F3 is handled in the KeyDown handler.
-        e.Graphics.DrawString("F3", New Font("tahoma", 8, FontStyle.Underline), Brushes.DarkRed, 2, 2)
+        Using fuenteTecla As New Font("tahoma", 8, FontStyle.Underline)
+            e.Graphics.DrawString("F3", fuenteTecla, Brushes.DarkRed, 2, 2)
+        End Using
     End Sub
 
     Private Sub TextBox1_GotFocus(sender As Object, e As EventArgs) Handles TextBox1.GotFocus
