@@ -2,6 +2,7 @@ Public Class FormSelImagenO
     Public Titulo As String = "" 'Titulo que aparecera en la parte superior izquierda
     Public NombreImagenRetornada As String = "" 'Retornara el nombre de la imagen seleccionada
     Public ImagenPreSeleccionada As String = "" 'Esta es la que estara pre sleccionada
+    Private FotosCargadas As New List(Of PictureBox) 'Imagenes cargadas para liberarlas al cerrar
     Private Sub FormSelImagenO_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Me.Cursor = Cursors.WaitCursor
         Me.LabTratamiento.Text = Me.Titulo
@@ -64,6 +65,9 @@ Public Class FormSelImagenO
                         Dim Area As Rectangle = New Rectangle(0, 0, ImagenTemporal2.Width - 4, ImagenTemporal2.Height - 4)
                         Dim Lapiz As Pen = New Pen(Brushes.Blue, 8)
                         Pluma.DrawRectangle(Lapiz, Area)
+                        Lapiz.Dispose()
+                        Pluma.Dispose()
+                        NPF.Image.Dispose()
                         NPF.Image = ImagenTemporal2 'Pasamos nuevamente nuestra imagen al objeto
                     End If
                     Me.ToolTipAyuda.SetToolTip(NPF, NPF.Tag.ToString)
@@ -74,6 +78,7 @@ Public Class FormSelImagenO
                     NewX += NPF.Width + IniciaX
                     AddHandler NPF.Click, AddressOf Foto_Click
                     Me.FlpContenedor.Controls.Add(NPF)
+                    FotosCargadas.Add(NPF)
                 End If
             End If
         Next
@@ -87,6 +92,17 @@ Public Class FormSelImagenO
 
     Private Sub BtnCerrar_Click(sender As Object, e As EventArgs) Handles BtnCerrar.Click
         Me.Close()
+    End Sub
+
+    Private Sub FormSelImagenO_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        For Each Foto As PictureBox In FotosCargadas
+            If Foto.Image IsNot Nothing Then
+                Dim Imagen As Image = Foto.Image
+                Foto.Image = Nothing
+                Imagen.Dispose()
+            End If
+        Next
+        FotosCargadas.Clear()
     End Sub
 
     Private Sub LabTratamiento_Click(sender As Object, e As EventArgs) Handles LabTratamiento.Click
