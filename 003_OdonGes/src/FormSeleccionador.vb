@@ -14,6 +14,7 @@ Public Class FormSeleccionador
     Public centrar As Boolean = False
 
     Private claseBD As New ClassBD
+    Private fuenteEtiquetas As Font = Nothing
 
     Private Sub FormSeleccionador_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim rws() As DataRow = Nothing
@@ -55,7 +56,8 @@ Public Class FormSeleccionador
                     xx.ForeColor = Color.White
                     xx.Text = r(campo)
                     xx.TextAlign = ContentAlignment.MiddleCenter
-                    xx.Font = New Font(Me.Font.Name, 15)
+                    If fuenteEtiquetas Is Nothing Then fuenteEtiquetas = New Font(Me.Font.Name, 15)
+                    xx.Font = fuenteEtiquetas
                     ' The id is stored as text, so seleccionadoId comes back as a String whatever
                     ' the column type.
                     xx.Tag = CStr(r(campoId))
@@ -108,6 +110,10 @@ Public Class FormSeleccionador
         seleccionadoId = elegido.Tag
         seleccionado = elegido.Text
         Me.Close()
+    End Sub
+
+    Private Sub FormSeleccionador_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If fuenteEtiquetas IsNot Nothing Then fuenteEtiquetas.Dispose()
     End Sub
 
 End Class
