@@ -708,6 +708,7 @@ Public Class FormUsuarioDetalle
             If Not f.Epaciente Is Nothing Then
                 cUsuario.eUsuario.FichaId = f.Epaciente.PacienteCp
                 ButtonVerFicha.Text = "Ver ficha"
+                HayCambios = True
             End If
             f.Dispose()
             Me.Cursor = Cursors.Default
