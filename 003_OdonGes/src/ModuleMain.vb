@@ -573,7 +573,7 @@ Module ModuleMain
                     rBD = carpetaDatos
                 Else
                     carpetaDatos = rBD
-                    carpetaBase = (rBD & "Base")
+                    carpetaBase = (rBD.TrimEnd("\"c) & "\Base")
                 End If
 
                 If Not rBD.EndsWith("\") Then rBD = rBD & "\"
@@ -817,7 +817,6 @@ Module ModuleMain
                 ' Find throws.
                 drEquipo = DScomun.Tables("CONFI_HORIZONTAL").Rows.Find(1)
                 If Not drEquipo Is Nothing Then drEquipo.Item("Servidor") = True
-                If Not drEquipo Is Nothing Then drEquipo.Item("SesionIniciada") = True
 
                 puestoServidor = 1
             End If
@@ -1174,7 +1173,7 @@ ErrorTecla:
 
         Dim expresion As String = ""
 
-        expresion = "[a-z0-9!#$%&'*+/=?^_`{|}~-]+(?:\.[a-z0-9!#$%&'*+/=?^_`{|}~-]+)*@(?:[a-z0-9](?:[a-z0-9-]*[a-z0-9])?\.)+[a-z0-9](?:[a-z0-9-]*[a-z0-9])?"
+        expresion = "\A[a-z0-9!#$%&'*+/=?^_`{|}~-]+(?:\.[a-z0-9!#$%&'*+/=?^_`{|}~-]+)*@(?:[a-z0-9](?:[a-z0-9-]*[a-z0-9])?\.)+[a-z0-9](?:[a-z0-9-]*[a-z0-9])?\z"
         Dim myRegex As New Text.RegularExpressions.Regex(expresion)
 
         Return myRegex.Match(email).Success
