@@ -61,7 +61,7 @@ Public Class FormBonos
 
     Private Function CargarDatos() As Boolean
         Dgv.DataSource = cAsociada.ObtenerBonosActivos(idCliente)
-        Return True
+        Return Dgv.Columns.Count > 0
     End Function
 
     Private Sub FormatearGrid()
