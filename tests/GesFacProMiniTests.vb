@@ -117,6 +117,9 @@ Public Class FacturacionTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Respuesta = DialogResult.None
+        ' Start-up only ever sets this flag, never clears it: off again for the next test.
+        gExigirTitular = False
         For Each abierto As Form In abiertos
             abierto.Dispose()
         Next
@@ -147,6 +150,11 @@ Public Class FacturacionTests
     Private Shared Function Hijo(Of T As Control)(formulario As Control, nombre As String) As T
         Return CType(formulario.Controls.Find(nombre, True)(0), T)
     End Function
+
+    ''' <summary>Raises a control's event as Windows Forms does, through its protected On&lt;evento&gt;.</summary>
+    Private Shared Sub Lanzar(control As Control, evento As String, e As EventArgs)
+        control.GetType.GetMethod("On" & evento, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {e.GetType}, Nothing).Invoke(control, {e})
+    End Sub
 
     ''' <summary>An invoice opened as the odontogram's BtnFacturar opens it, for the patient's account 2.</summary>
     Private Function Factura(ParamArray codigos() As String) As FormDFactura
@@ -202,6 +210,20 @@ Public Class FacturacionTests
     End Sub
 
     <Fact>
+    Public Sub ConTitularObligatorio_PresupuestoYFacturaConTitularSeGraban()
+        pConfiguracion("EXIGIR TITULAR") = "1"
+        Assert.Equal("OK", InicializarGesFacProMini())
+        Dim presupuesto As New FormDPresupuesto
+        presupuesto.eTitularDesdeVinculada = New ClassEntidadCliente With {.Id = 2, .NombreRazon = "PEREZ LOPEZ ANA"}
+        presupuesto.cPresupuesto.entidad.IdUsuario = 1
+        presupuesto.cPresupuesto.entidad.LineasTratamientos = Tratamientos({"0101"})
+        Abrir(presupuesto)
+        Hijo(Of Button)(presupuesto, "ButtonGrabar").PerformClick()
+        Assert.Equal("P" & anyo & "000001", presupuesto.cPresupuesto.entidad.NumDocumento)
+        Assert.Equal("F" & anyo & "000001", Grabada("0101").cFactura.entidad.NumDocumento)
+    End Sub
+
+    <Fact>
     Public Sub Factura_SinLineasNoSeGrabaNiGastaNumero()
         Dim editor As FormDFactura = Factura()
         Hijo(Of Button)(editor, "ButtonGrabar").PerformClick()
@@ -233,6 +255,49 @@ Public Class FacturacionTests
         Assert.True(cobro.IsDisposed)
         Assert.Equal(0.0, CDbl(Bd("SELECT Pendiente FROM D_FACTURAS WHERE Id=@v0", factura.entidad.Id)), 2)
         Assert.Equal(2L, Bd("SELECT COUNT(*) FROM MOVIMIENTOS WHERE IdDocumento=@v0 AND IdForma=@v1", factura.entidad.Id, 1))
+    End Sub
+
+    <Fact>
+    Public Sub Cobro_EnEfectivoDeMasApuntaSoloLoPendienteYCierra()
+        Dim factura As ClassFactura = Grabada("0101", "0303").cFactura
+        Dim cobro As FormCobrosPagos = Abrir(New FormCobrosPagos With {.total = factura.entidad.Total, .pendiente = factura.entidad.Total,
+            .idDocumento = factura.entidad.Id, .titularId = 2})
+        Hijo(Of TextBox)(cobro, "TexEntregado").Text = "200"
+        Hijo(Of Button)(cobro, "ComAceptarOperacion").PerformClick()
+        Assert.Equal(0.0, CDbl(Bd("SELECT Pendiente FROM D_FACTURAS WHERE Id=@v0", factura.entidad.Id)), 2)
+        Assert.True(cobro.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub FacturaGrabada_OtraVezElMismoArticuloSumaCantidadEImporteEnSuLinea()
+        Dim editor As FormDFactura = Grabada("0101")
+        Dim codigo As TextBox = Hijo(Of TextBox)(editor, "TextBoxCodigo")
+        codigo.Text = "0101"
+        Lanzar(codigo, "KeyUp", New KeyEventArgs(Keys.Enter))
+        Hijo(Of Button)(editor, "ButtonLineaAceptar").PerformClick()
+        Assert.Equal(2.0, CDbl(Bd("SELECT Cantidad FROM D_FACTURAS_LINEAS WHERE IdDocumento=@v0", editor.cFactura.entidad.Id)))
+        Assert.Equal(80.0, CDbl(Bd("SELECT Importe FROM D_FACTURAS_LINEAS WHERE IdDocumento=@v0", editor.cFactura.entidad.Id)))
+    End Sub
+
+    <Fact>
+    Public Sub FacturaGrabada_SuUnicaLineaAPrecioCeroSeGuarda()
+        Dim editor As FormDFactura = Grabada("0101")
+        Lanzar(Hijo(Of DataGridView)(editor, "DgvLineas"), "CellDoubleClick", New DataGridViewCellEventArgs(0, 0))
+        Hijo(Of TextBox)(editor, "TextBoxPVP").Text = "0"
+        Respuesta = DialogResult.Yes ' selling below cost, confirmed
+        Hijo(Of Button)(editor, "ButtonLineaAceptar").PerformClick()
+        Assert.Equal(0.0, CDbl(Bd("SELECT PVP FROM D_FACTURAS_LINEAS WHERE IdDocumento=@v0", editor.cFactura.entidad.Id)))
+    End Sub
+
+    <Fact>
+    Public Sub FacturaGrabada_CambioDeFechaSeGuarda()
+        Dim editor As FormDFactura = Grabada("0101")
+        Respuesta = DialogResult.Yes ' both date confirmations
+        Lanzar(Hijo(Of Label)(editor, "LabelFecha"), "DoubleClick", EventArgs.Empty)
+        Hijo(Of DateTimePicker)(editor, "DtpFecha").Value = Today.AddDays(-1)
+        Assert.True(Hijo(Of DateTimePicker)(editor, "DtpFecha").Focused)
+        Hijo(Of TextBox)(editor, "TextBoxCodigo").Focus()
+        Assert.Equal(Today.AddDays(-1), CDate(Bd("SELECT Fecha FROM D_FACTURAS WHERE Id=@v0", editor.cFactura.entidad.Id)).Date)
     End Sub
 
     <Fact>
