@@ -53,6 +53,25 @@ Public Class ImpresionTests
         Return False
     End Function
 
+    ''' <summary>Whether two sheets are drawn alike, pixel for pixel, between y0 and y1 (millimetres), across the width.</summary>
+    Private Shared Function MismaTinta(hoja As Bitmap, otra As Bitmap, y0 As Integer, y1 As Integer) As Boolean
+        For x As Integer = 0 To hoja.Width - 1
+            For y As Integer = y0 * 4 To y1 * 4 - 1
+                If hoja.GetPixel(x, y) <> otra.GetPixel(x, y) Then Return False
+            Next
+        Next
+        Return True
+    End Function
+
+    ''' <summary>The invoice's rows, each with detalles lines of detail below it.</summary>
+    Private Shared Function ConDetalles(lineas As Integer, detalles As Integer) As ClassImpresion
+        Dim impresion As ClassImpresion = Factura(lineas)
+        For Each fila As DataRow In impresion.entidad.Lineas.Rows
+            fila("Detalles") = String.Join(vbCrLf, Enumerable.Range(1, detalles).Select(Function(d) "DETALLE " & d))
+        Next
+        Return impresion
+    End Function
+
     <Fact>
     Public Sub UnaFacturaPoneSusLineasImportesYTotalesEnSuSitio()
         Dim mas As Boolean
@@ -88,5 +107,28 @@ Public Class ImpresionTests
         ' the next job starts again at the first line
         Hoja(AddressOf impresion.ImprimirFacturaA4, mas)
         Assert.True(mas)
+    End Sub
+
+    <Fact>
+    Public Sub UnaFilaCuyoDetalleSigueEnOtraHoja_SeImprimeUnaVezYSumaSuImporteUnaVez()
+        ' A4: the sixth row's last two detail lines go to the second page
+        Dim impresion As ClassImpresion = ConDetalles(9, 6)
+        Dim mas As Boolean
+        Hoja(AddressOf impresion.ImprimirFacturaA4, mas)
+        Assert.True(mas)
+        Dim ultima As Bitmap = Hoja(AddressOf impresion.ImprimirFacturaA4, mas)
+        Assert.False(mas)
+        ' SUMA, taxes and TOTAL as for the same rows without details
+        Assert.True(MismaTinta(ultima, Hoja(AddressOf Factura(9).ImprimirFacturaA4, mas), 240, 285))
+
+        ' A5: about a row and a half fits each half-sheet, the rest carries over
+        impresion = ConDetalles(6, 3)
+        Dim hojas As Integer = 0
+        Do
+            hojas += 1
+            ultima = Hoja(AddressOf impresion.ImprimirFacturaA5, mas)
+        Loop While mas AndAlso hojas < 12
+        Assert.Equal(4, hojas)
+        Assert.True(MismaTinta(ultima, Hoja(AddressOf Factura(6).ImprimirFacturaA5, mas), 102, 145))
     End Sub
 End Class
