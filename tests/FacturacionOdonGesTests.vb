@@ -24,6 +24,7 @@ Public Class FacturacionOdonGesTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Respuesta = DialogResult.None
         ModuleMain.facturacionPresente = False
+        GesFacProMini.ModuleMain.gAgruparElementosDocumento = True
     End Sub
 
     Private Function Facturacion(sql As String, ParamArray valores() As Object) As Object
@@ -135,6 +136,15 @@ Public Class FacturacionOdonGesTests
         Dim idFactura As Object = Facturacion("SELECT Id FROM D_FACTURAS WHERE IdCliente=@v0", cliente.entidad.Id)
         Assert.NotNull(idFactura)
         Assert.Equal($"1:{idFactura},2:0,3:{idFactura}", Valor("SELECT GROUP_CONCAT(Id_tratamiento || ':' || Id_documento) FROM O_TRATAMIENTOS WHERE cp=1"))
+    End Sub
+
+    <Fact>
+    Public Sub SinAgruparRepetidos_LaFacturaDelOdontogramaQuedaApuntadaEnCadaTratamiento()
+        Facturacion("UPDATE CONFI_VERTICAL SET VALOR1=@v0 WHERE CLAVE=@v1", "0", "AGRUPAR ITEMS REPETIDOS EN DOCUMENTO")
+        ' Two fillings: treatments 1 and 3 get a line each
+        bd.EjecutarComando(ModuleMain.ccMain, "UPDATE O_TRATAMIENTOS SET Codigo=@p1 WHERE Id_tratamiento=1", New Dictionary(Of String, Object) From {{"@p1", "0202"}}, False)
+        LaFacturaDelOdontograma_QuedaApuntadaEnSusTratamientos()
+        Assert.Equal(2L, Facturacion("SELECT COUNT(*) FROM D_FACTURAS_LINEAS WHERE Codigo=@v0", "0202"))
     End Sub
 End Class
 
