@@ -75,12 +75,14 @@ Public Class RecetaOficialTests
                                                      .pacienteDni = "00000001R", .pacienteAnyoNacimiento = "1975"}
         receta.Show()
         receta.DGV.Rows(0).Cells("Posología").Value = "1-1-1"
+        receta.DGV.Rows(0).Cells("Instrucciones al paciente").Value = "Con alimentos & agua"
         receta.BtnImprimir.PerformClick()
         Dim traspaso As XElement = XDocument.Load(Unidad & "/Lanletec/Odonges/RecetatorUSB/9/Traspaso_Recetator.xml").Root
         Assert.Equal("LUISA FERNANDEZ MEJIAS", traspaso.Element("paciente").Element("nombrepaciente").Value)
         Assert.Equal("00000001R", traspaso.Element("paciente").Element("nifpaciente").Value)
         Assert.Equal({"AMOXICILINA 500 MG"}, traspaso.Elements("medicamento").Select(Function(m) m.Element("nombremedicamento").Value))
         Assert.Equal("1-1-1", traspaso.Element("medicamento").Element("psologia").Value)
+        Assert.Equal("Con alimentos & agua", traspaso.Element("medicamento").Element("instruccionesalpaciente").Value)
     End Sub
 End Class
 

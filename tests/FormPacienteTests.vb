@@ -226,6 +226,43 @@ Public Class FormPacienteTests
     End Sub
 
     <Fact>
+    Public Sub UnDocumentoEditadoConservaSuExtension_YUnArchivoQueNoSePuedeCopiarNoBorraOtroDocumento()
+        Dim tipo As Integer = bd.EjecutarComando(ModuleMain.ccMain, "INSERT INTO GESTION_DOCUMENTAL_TIPOS (Tipo) VALUES (@p1)", New Dictionary(Of String, Object) From {{"@p1", "INFORME"}}, True)
+        ModuleMain.dicTiposDocumentos = New Dictionary(Of Integer, String) From {{tipo, "INFORME"}}
+        Dim cp As Integer = NuevoPaciente("RUIZ", "EVA", #3/15/1990#)
+        Dim origen As String = Path.GetTempFileName
+        ModuleMain.dicUsuariosAgenda = New Dictionary(Of Integer, String)
+        ModuleMain.puestoMensajeria = False
+        Using principal As FormMain = Mostrar(Global.OdonGes.My.MyProject.Forms.FormMain), ficha As FormPaciente = AbrirFicha(cp)
+            Pulsar(ficha.ButtonDocumentos)
+            Using lista As FormGestionDocumental = principal.MdiChildren.OfType(Of FormGestionDocumental).Single(Function(f) f.Name = "FormGD" & cp)
+                For documento = 1 To 2
+                    Pulsar(lista.ButtonNuevo)
+                    Dim nuevo As FormGesDocDetalle = principal.MdiChildren.OfType(Of FormGesDocDetalle).Single
+                    nuevo.LabelDocSeleccionado.Text = origen
+                    nuevo.ComboBoxTipo.SelectedValue = tipo
+                    Pulsar(nuevo.ButtonGrabar)
+                    nuevo.Close()
+                Next
+                lista.Dgv.CurrentCell = lista.Dgv.Rows.Cast(Of DataGridViewRow).Single(Function(f) CInt(f.Cells("Id").Value) = 2).Cells("Nota")
+                Pulsar(lista.ButtonEditar)
+                Dim detalle As FormGesDocDetalle = principal.MdiChildren.OfType(Of FormGesDocDetalle).Single
+                detalle.TextBoxNota.Text = "REVISADO"
+                Pulsar(detalle.ButtonGrabar)
+                Assert.Equal(".tmp", Valor("SELECT Extension FROM GESTION_DOCUMENTAL WHERE Id=@p1", 2))
+                ' A new file that is gone by the time it is saved: the copy fails
+                File.Delete(origen)
+                detalle.LabelDocSeleccionado.Text = origen
+                detalle.TextBoxNota.Text = "NUEVA COPIA"
+                Pulsar(detalle.ButtonGrabar)
+                detalle.Close()
+            End Using
+        End Using
+        Assert.Equal(2L, Valor("SELECT COUNT(*) FROM GESTION_DOCUMENTAL WHERE PacienteId=@p1", cp))
+        Assert.Equal(".tmp", Valor("SELECT Extension FROM GESTION_DOCUMENTAL WHERE Id=@p1", 2))
+    End Sub
+
+    <Fact>
     Public Sub ElConsentimientoDeUnMenorSaleEnPdfConSusDatosLosDeSuTutorYSuMedico_UnSegundoLoSustituye()
         bd.EjecutarComando(ModuleMain.ccMain, "UPDATE Usuarios SET Nombre=@p1, EsMedico=1, Activo=1, Genero=0 WHERE Id=1", New Dictionary(Of String, Object) From {{"@p1", "LAURA GOMEZ"}}, False)
         bd.EjecutarConsulta(ModuleMain.DScomun, "SELECT * FROM Usuarios", "USUARIOS", Nothing, False, True)
