@@ -216,6 +216,18 @@ Public Class FormAgendaTests
     End Sub
 
     <Fact>
+    Public Sub ElCalendarioDeUnMesDeUnAñoAnteriorAbreElDiaElegido()
+        Dim principal As FormMain = MostrarPrincipal()
+        Dim pasado As Date = lunes.AddDays(-7 * 60)
+        Dim calendario As New FormCalendario With {.titularId = 1, .fecha = pasado.ToShortDateString}
+        calendario.Show()
+        Dim boton As Button = calendario.Controls.OfType(Of Button).First(Function(b) b.Enabled AndAlso b.Text = CStr(pasado.Day))
+        boton.PerformClick()
+        boton.PerformClick()
+        Assert.Equal(FormateaFechaLarga(pasado), principal.MdiChildren.OfType(Of FormAgenda).Single.LabelFecha.Text)
+    End Sub
+
+    <Fact>
     Public Sub ElBuscadorAbreLaAgendaEnElDiaDeLaCita()
         Dim principal As FormMain = MostrarPrincipal()
         agenda.RecargarAgenda(-1, lunes.AddDays(3).ToShortDateString)

@@ -105,6 +105,19 @@ Public Class MenusOdonGesTests
     End Sub
 
     <Fact>
+    Public Sub Parametros_UnoQueAñadeElArranqueSeGuardaYSeAplica()
+        ' Not in a new database: start-up adds it
+        InicializarVariablesGlobales()
+        Using parametros As New FormConfiVertical
+            parametros.Show()
+            Escribir(parametros.Dgv, Fila(parametros.Dgv, "CLAVE", "UNA AGENDA POR TITULAR"), "VALOR1", "1")
+            parametros.Close()
+        End Using
+        Assert.Equal("1", Sql("SELECT VALOR1 FROM CONFI_VERTICAL WHERE CLAVE='UNA AGENDA POR TITULAR'"))
+        Assert.True(UnaAgendaPorTitular)
+    End Sub
+
+    <Fact>
     Public Sub ParametrosPC_SinServidorNoSeCierra_LaImpresoraEscritaSeGuarda()
         Sql("UPDATE CONFI_HORIZONTAL SET NombrePC='PC1', Servidor=1 WHERE Estacion=1")
         Assert.True(pConfiguracion.CargarHorizontal())
@@ -215,6 +228,25 @@ Public Class MenusOdonGesTests
     End Sub
 
     <Fact>
+    Public Sub EstadosCita_UnoCorregidoYLlevadoMasAbajoGuardaSuTextoYSuColor()
+        Assert.True(CreaDiccionarioEstados())
+        Using estados As New FormEstadosCita
+            estados.Show()
+            estados.ButtonNuevo.PerformClick()
+            estados.TextBoxLeyenda.Text = "ATENDIDO"
+            estados.ButtonOk.PerformClick()
+            estados.Dgv.CurrentCell = estados.Dgv.Rows(Fila(estados.Dgv, "Leyenda", "CITADO")).Cells("Leyenda")
+            estados.ButtonEditar.PerformClick()
+            estados.TextBoxLeyenda.Text = "CITADO POR TELEFONO"
+            ' As the colour picker leaves it
+            estados.LabelGrupoColorCodigo.Text = CStr(Color.Yellow.ToArgb)
+            estados.ComboBoxOrden.SelectedItem = 2
+            estados.ButtonOk.PerformClick()
+        End Using
+        Assert.Equal("ATENDIDO|-1,CITADO POR TELEFONO|-256", Sql("SELECT GROUP_CONCAT(Leyenda || '|' || Color) FROM (SELECT Leyenda, Color FROM ESTADOS_LEYENDAS ORDER BY Numero)"))
+    End Sub
+
+    <Fact>
     Public Sub Listados_NoAcudenNiAvisan_Fase4SinFactura_Citas()
         Sql("INSERT INTO PACIENTES (Nombre, Apellidos) VALUES ('MARIA', 'PEREZ')")
         For Each cita As Integer() In {({-10, 2}), ({-40, 2}), ({2, 1})}
@@ -236,6 +268,19 @@ Public Class MenusOdonGesTests
             citas.DtpHasta.Value = Today.AddDays(2)
             citas.ButtonGenerar.PerformClick()
             Assert.Equal(3, citas.Dgv.Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Listados_LasCitasDeVariosDiasSalenPorDiaYHora()
+        Sql("INSERT INTO AGENDA_CITACION (Fecha, HoraI, HoraF, Paciente, TitularId) VALUES (@p0, '09:00', '09:30', 'MAÑANA', 1), (@p1, '10:00', '10:30', 'HOY', 1)", Today.AddDays(1), Today)
+        dicTitularesAgenda = New Dictionary(Of Integer, String)
+        Using citas As New FormListadoCitas
+            citas.Show()
+            citas.DtpDesde.Value = Today
+            citas.DtpHasta.Value = Today.AddDays(1)
+            citas.ButtonGenerar.PerformClick()
+            Assert.Equal({"HOY", "MAÑANA"}, citas.Dgv.Rows.Cast(Of DataGridViewRow).Select(Function(f) CStr(f.Cells("Paciente").Value)))
         End Using
     End Sub
 
@@ -304,6 +349,26 @@ Public Class MenusOdonGesTests
         End Using
         Assert.Equal("luis1|1|0|0", Sql("SELECT Clave || '|' || EsMedico || '|' || EjecutarPrograma || '|' || Activo FROM Usuarios WHERE Id=2"))
         Assert.False(dicUsuariosEjecucion.ContainsKey(2))
+    End Sub
+
+    <Fact>
+    Public Sub Usuarios_LaFichaAsociadaAUnoQueYaExisteSeGuarda()
+        Sql("INSERT INTO PACIENTES (Nombre, Apellidos) VALUES ('ANA', 'ADMIN')")
+        Assert.True(CargaUsuarios())
+        CrearDiccionarios()
+        Using lista As New FormUsuarios
+            lista.Show()
+            lista.Dgv.CurrentCell = lista.Dgv.Rows(Fila(lista.Dgv, "Nombre", "ANA ADMIN")).Cells("Nombre")
+            AlAbrirse(Of FormUsuarioDetalle)(
+                Sub(detalle)
+                    AlAbrirse(Of FormPacientes)(Sub(fichas) fichas.ButtonCaptura.PerformClick())
+                    detalle.ButtonVerFicha.PerformClick()
+                    detalle.ButtonGrabar.PerformClick()
+                    detalle.Close()
+                End Sub)
+            lista.ButtonEditar.PerformClick()
+        End Using
+        Assert.Equal("1", Sql("SELECT FichaId FROM Usuarios WHERE Id=1"))
     End Sub
 
     <Fact>
