@@ -29,9 +29,9 @@ Public Class ClassCobrosPagos
         ' Inserta un credito o debito en una factura de cliente
         ' ********************************************************
         Dim resultado As Integer = 0 ' 0 = ha habido un fallo
-        ' errores holds True only while every step so far has succeeded; each later step runs only
+        ' todoCorrecto is True while every step so far has succeeded; each later step runs only
         ' if it is still True.
-        Dim errores As Boolean = False
+        Dim todoCorrecto As Boolean = False
 
         Try
             If CrearConexion(True, True, Nothing) = False Then Return resultado
@@ -62,10 +62,10 @@ Public Class ClassCobrosPagos
             respComando = EjecutarComandoConTrasaccion(False, False, True, False, True, "")
             If respComando > 0 Then
                 resultado = respComando
-                errores = True
+                todoCorrecto = True
             End If
 
-            If errores Then
+            If todoCorrecto Then
                 Dim newPendiente As Single = 0
                 ' Uses the unsigned amount whatever the origin. Example: pendiente 100, Importe
                 ' 30.004, two decimals gives 70.
@@ -78,11 +78,11 @@ Public Class ClassCobrosPagos
                     .Add("@pId", idDocumento)
                 End With
                 respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-                If respComando <= 0 Then errores = False
+                If respComando <= 0 Then todoCorrecto = False
             End If
 
             ' With no open closure (IdCierre 0) the cash totals are left untouched.
-            If errores AndAlso entidad.IdCierre > 0 Then
+            If todoCorrecto AndAlso entidad.IdCierre > 0 Then
                 ' --- Actualizar el efectivo del cierre de caja
                 listaParametros = New Dictionary(Of String, Object)
                 ' entidad.Forma is placed into the SQL as a CIERRES column name, so it must hold
@@ -98,10 +98,10 @@ Public Class ClassCobrosPagos
                 comandoSql += " WHERE Id=@pId"
                 listaParametros.Add("@pId", entidad.IdCierre)
                 respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-                If respComando <= 0 Then errores = False
+                If respComando <= 0 Then todoCorrecto = False
             End If
 
-            If errores Then
+            If todoCorrecto Then
                 ' The advance row gets Haber 0, LineaId 0 and CierreId 0. Its TPV comes from
                 ' puestoIdTPV, not from entidad.IdTPV.
                 If esAnticipo Then
@@ -117,9 +117,9 @@ Public Class ClassCobrosPagos
                     listaParametros.Add("@pTPVId", puestoIdTPV)
                     listaParametros.Add("@pCierreId", 0)
                     respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-                    If respComando <= 0 Then errores = False
+                    If respComando <= 0 Then todoCorrecto = False
 
-                    If errores Then
+                    If todoCorrecto Then
                         ' For purchases only the advance row is written; no customer or supplier
                         ' totals change.
                         Select Case vieneDesde
@@ -134,7 +134,7 @@ Public Class ClassCobrosPagos
                                 listaParametros.Add("@pImportePendiente", importe)
                                 listaParametros.Add("@pId", titularId)
                                 respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-                                If respComando <= 0 Then errores = False
+                                If respComando <= 0 Then todoCorrecto = False
                         End Select
                     End If
                 Else
@@ -148,15 +148,15 @@ Public Class ClassCobrosPagos
                         listaParametros.Add("@pImportePendiente", importe)
                         listaParametros.Add("@pId", titularId)
                         respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-                        If respComando <= 0 Then errores = False
+                        If respComando <= 0 Then todoCorrecto = False
                     End If
                 End If
             End If
 
-            ' errores is passed to CerrarConexion together with the close. A failed close also
+            ' todoCorrecto is passed to CerrarConexion together with the close. A failed close also
             ' forces 0 even when every step succeeded.
-            If CerrarConexion(True, errores) Then
-                If errores = False Then resultado = 0
+            If CerrarConexion(True, todoCorrecto) Then
+                If todoCorrecto = False Then resultado = 0
             Else
                 resultado = 0
             End If
@@ -211,7 +211,7 @@ Public Class ClassCobrosPagos
             If respComando > 0 Then resultado = True
         Else
             ' --- Si hay caja abierta, hay que ajustar el efectivo en caja con transacciones
-            Dim errores As Boolean = False
+            Dim todoCorrecto As Boolean = False
 
             If CrearConexion(True, True, Nothing) = False Then Return resultado
 
@@ -231,15 +231,15 @@ Public Class ClassCobrosPagos
                 listaParametros.Add("@pImporte2", entidadOld.Importe)
                 listaParametros.Add("@pId", entidadOld.IdCierre)
                 respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-                ' Success needs both updates to affect rows; otherwise errores stays False and
+                ' Success needs both updates to affect rows; otherwise todoCorrecto stays False and
                 ' that is passed on to CerrarConexion.
                 If respComando > 0 Then
                     resultado = True
-                    errores = True
+                    todoCorrecto = True
                 End If
             End If
 
-            If CerrarConexion(True, errores) = False Then resultado = False
+            If CerrarConexion(True, todoCorrecto) = False Then resultado = False
         End If
 
         Return resultado
@@ -255,7 +255,7 @@ Public Class ClassCobrosPagos
         ' ********************************************************
         Dim resultado As Boolean = 0
         Dim nuevoPendiente As Single = 0
-        Dim errores As Boolean = False
+        Dim todoCorrecto As Boolean = False
         Dim importe As Single = 0
         Dim tablaDoc As String = ""
 
@@ -276,9 +276,9 @@ Public Class ClassCobrosPagos
             listaParametros = New Dictionary(Of String, Object)
             listaParametros.Add("@pId", entidad.Id)
             respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-            If respComando > 0 Then errores = True
+            If respComando > 0 Then todoCorrecto = True
 
-            If errores Then
+            If todoCorrecto Then
                 ' Adds back the signed amount. Example for an invoice: pendiente 70, importe 30
                 ' gives 100.
                 nuevoPendiente = Math.Round(pendiente + importe, gNumDecimales)
@@ -290,7 +290,7 @@ Public Class ClassCobrosPagos
                     .Add("@pId", idDocumento)
                 End With
                 respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-                If respComando <= 0 Then errores = False
+                If respComando <= 0 Then todoCorrecto = False
             End If
         Else
             ' --- Borrar el movimiento
@@ -298,9 +298,9 @@ Public Class ClassCobrosPagos
             listaParametros = New Dictionary(Of String, Object)
             listaParametros.Add("@pId", entidad.Id)
             respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-            If respComando > 0 Then errores = True
+            If respComando > 0 Then todoCorrecto = True
 
-            If errores Then
+            If todoCorrecto Then
                 ' --- Actualizar el efectivo del cierre de caja
                 listaParametros = New Dictionary(Of String, Object)
                 ' Reverses the closure by entidad.Importe as stored in the entity.
@@ -315,9 +315,9 @@ Public Class ClassCobrosPagos
                 comandoSql += " WHERE Id=@pId"
                 listaParametros.Add("@pId", entidad.IdCierre)
                 respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-                If respComando <= 0 Then errores = False
+                If respComando <= 0 Then todoCorrecto = False
 
-                If errores Then
+                If todoCorrecto Then
                     nuevoPendiente = Math.Round(pendiente + importe, gNumDecimales)
                     ' --- Actualizar el pendiente del documento
                     comandoSql = String.Format("UPDATE {0} SET Pendiente=@pPendiente WHERE Id=@pId", tablaDoc)
@@ -327,12 +327,12 @@ Public Class ClassCobrosPagos
                         .Add("@pId", idDocumento)
                     End With
                     respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-                    If respComando <= 0 Then errores = False
+                    If respComando <= 0 Then todoCorrecto = False
                 End If
             End If
         End If
 
-        If errores Then
+        If todoCorrecto Then
             If esAnticipo Then
                 ' --- Borrar el movimiento de la tabla de anticipos
                 comandoSql = "UPDATE ANTICIPOS_CLIENTES SET Debe=Debe-@pDebe WHERE DocumentoId=@pDocumentoId"
@@ -340,9 +340,9 @@ Public Class ClassCobrosPagos
                 listaParametros.Add("@pDebe", importe)
                 listaParametros.Add("@pDocumentoId", idDocumento)
                 respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-                If respComando <= 0 Then errores = False
+                If respComando <= 0 Then todoCorrecto = False
 
-                If errores Then
+                If todoCorrecto Then
                     Select Case vieneDesde
                         Case "F"
                             ' --- QUITAR el anticipo del cliente
@@ -355,7 +355,7 @@ Public Class ClassCobrosPagos
                             listaParametros.Add("@pImportePendiente", importe)
                             listaParametros.Add("@pId", titularId)
                             respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-                            If respComando <= 0 Then errores = False
+                            If respComando <= 0 Then todoCorrecto = False
                     End Select
                 End If
             Else
@@ -367,15 +367,15 @@ Public Class ClassCobrosPagos
                     listaParametros.Add("@pImportePendiente", importe)
                     listaParametros.Add("@pId", titularId)
                     respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
-                    If respComando <= 0 Then errores = False
+                    If respComando <= 0 Then todoCorrecto = False
                 End If
             End If
         End If
 
         ' Starts from False so any failed step or failed close returns False.
         resultado = False
-        If CerrarConexion(True, errores) Then
-            If errores Then resultado = True
+        If CerrarConexion(True, todoCorrecto) Then
+            If todoCorrecto Then resultado = True
         End If
 
         Return resultado
