@@ -112,7 +112,7 @@ Public Class ClaseSetup
         Set(ByVal value As Object)
 
             Dim fila As DataRow = Nothing
-            Dim calbio As Boolean = False
+            Dim hayCambio As Boolean = False
 
             fila = _tablaConfi_vertical.Rows.Find(clave)
             If fila Is Nothing Then
@@ -139,7 +139,7 @@ Public Class ClaseSetup
                     newfila("TIPO") = tipo
                     newfila("POR_DEFECTO") = value.ToString()
 
-                    calbio = True
+                    hayCambio = True
                 End If
 
             Else
@@ -151,13 +151,13 @@ Public Class ClaseSetup
                 respComando = EjecutarComando(False, "")
                 If respComando > 0 Then
                     fila("VALOR1") = value.ToString()
-                    calbio = True
+                    hayCambio = True
                 End If
 
 
             End If
 
-            If calbio = True Then
+            If hayCambio = True Then
                 If Not CargarVertical() Then
                     MsgBox("ERROR AL RECARGAR LA CONFIGURACIÓN VERTICAL. EL PROGRAMA FINALIZARÁ.", vbCritical)
                     End

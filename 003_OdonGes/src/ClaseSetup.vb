@@ -103,7 +103,7 @@ Public Class ClaseSetup
         Set(ByVal value As Object)
             Dim ROW As DataRow
             Dim queCC As String
-            Dim FallaPade As Boolean = False
+            Dim hayCambio As Boolean = False
             'COMPORBAMOS SI EXISTE UNA ROW EN EL DATATABLE CON EL COMENTARIO DEL TEXTO ====================================
             ROW = _tablaConfi_vertical.Rows.Find(clave)
             queCC = ccMain
@@ -132,7 +132,7 @@ Public Class ClaseSetup
                     ROW.Item("COMENTARIO") = ""
                     ROW.Item("TIPO") = tipo
                     ROW.Item("POR_DEFECTO") = value.ToString
-                    FallaPade = True
+                    hayCambio = True
 
                 End If
             Else
@@ -146,12 +146,12 @@ Public Class ClaseSetup
 
                 If respComando > 0 Then
                     ROW.Item("VALOR1") = value.ToString
-                    FallaPade = True
+                    hayCambio = True
                 End If
             End If
             ' The table is reloaded only when the database write changed a row. If the reload
             ' fails, End closes the application at once.
-            If FallaPade Then
+            If hayCambio Then
                 If Not CargarVertical() Then
                     MsgBox("ERROR AL RECARGAR LA CONFIGURACIÓN VERTICAL. EL PROGRAMA FINALIZARÁ.", MsgBoxStyle.Critical)
                     End
