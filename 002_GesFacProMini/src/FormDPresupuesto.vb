@@ -408,14 +408,14 @@ Public Class FormDPresupuesto
         ' Keeps the previous holder object so the error path can put it back.
         auxTitular = cPresupuesto.entidadTitular
 
-        Dim f2015 As New FormClientes
-        f2015.modoCaptura = True
-        f2015.ShowDialog()
+        Dim fCliente As New FormClientes
+        fCliente.modoCaptura = True
+        fCliente.ShowDialog()
         ' Nothing means the picker closed without a choice, and nothing changes.
-        If f2015.clienteSeleccionado IsNot Nothing Then
+        If fCliente.clienteSeleccionado IsNot Nothing Then
             'clientes: obtener cliente almacenado
             Dim cClientesLocal As New ClassClientes
-            cClientesLocal.entidad.Id = f2015.clienteSeleccionado("Id")
+            cClientesLocal.entidad.Id = fCliente.clienteSeleccionado("Id")
             If cClientesLocal.ObtenerCliente Then
                 'establecer el titular con los datos obtenidos
                 cPresupuesto.entidadTitular = New ClassEntidadCliente
@@ -464,7 +464,7 @@ Public Class FormDPresupuesto
             End If
         End If
         ' A form shown with ShowDialog is not disposed when it closes, so it is disposed here.
-        f2015.Dispose()
+        fCliente.Dispose()
         Cursor = Cursors.Default
     End Sub
 

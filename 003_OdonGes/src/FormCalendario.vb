@@ -837,23 +837,23 @@ Public Class FormCalendario
                 Exit Sub
             End If
 
-            Dim MoiAgeOdon As New FormAgenda
-            MoiAgeOdon.titularId = titularId
-            MoiAgeOdon.titular = titular
-            MoiAgeOdon.fecha = fechaSeleccionada
-            MoiAgeOdon.MdiParent = FormMain
+            Dim frmAgenda As New FormAgenda
+            frmAgenda.titularId = titularId
+            frmAgenda.titular = titular
+            frmAgenda.fecha = fechaSeleccionada
+            frmAgenda.MdiParent = FormMain
 
             ' Staggers new agendas by 50 pixels: offsets 0, 50 … 250, then back to 0. The counter
             ' belongs to this calendar instance.
             If ModuleMain.UnaAgendaPorTitular = False Then
-                MoiAgeOdon.DesX = desEjexAbrirAgenda * contadorAgendasAbiertas
+                frmAgenda.DesX = desEjexAbrirAgenda * contadorAgendasAbiertas
                 contadorAgendasAbiertas += 1
                 If contadorAgendasAbiertas > 5 Then
                     contadorAgendasAbiertas = 0
                 End If
             End If
 
-            MoiAgeOdon.Show()
+            frmAgenda.Show()
 
             Me.Cursor = Cursors.Default
 
