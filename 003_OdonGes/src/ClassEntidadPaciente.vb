@@ -25,10 +25,10 @@ Public Class ClassEntidadPaciente
     Public Property PacienteProfesion() As String = ""
     Public Property PacienteFultAct() As Date = Nothing
     Public Property PacienteNotas() As String = ""
-    Public Property PacienteAleta1() As String = ""
-    Public Property PacienteAleta2() As String = ""
-    Public Property PacienteAleta3() As String = ""
-    Public Property PacienteAleta4() As String = ""
+    Public Property PacienteAlerta1() As String = ""
+    Public Property PacienteAlerta2() As String = ""
+    Public Property PacienteAlerta3() As String = ""
+    Public Property PacienteAlerta4() As String = ""
     Public Property PacienteMovil() As String = ""
     Public Property PacienteSexo() As String = ""
     ''' <summary>

@@ -331,10 +331,10 @@ Partial Public Class FormOdontograma
                     .PacienteProvincia = claseBD.drRegistro("Provincia")
                     .PacienteCorreoE = claseBD.drRegistro("CorreoE")
                     .PacienteFechaN = claseBD.drRegistro("FechaN")
-                    .PacienteAleta1 = claseBD.drRegistro("Alerta1")
-                    .PacienteAleta2 = claseBD.drRegistro("Alerta2")
-                    .PacienteAleta3 = claseBD.drRegistro("Alerta3")
-                    .PacienteAleta4 = claseBD.drRegistro("Alerta4")
+                    .PacienteAlerta1 = claseBD.drRegistro("Alerta1")
+                    .PacienteAlerta2 = claseBD.drRegistro("Alerta2")
+                    .PacienteAlerta3 = claseBD.drRegistro("Alerta3")
+                    .PacienteAlerta4 = claseBD.drRegistro("Alerta4")
                     .PacienteTutorId = claseBD.drRegistro("TutorId")
                     .PacienteCuentaId = claseBD.drRegistro("CuentaId")
                 End With
@@ -342,10 +342,10 @@ Partial Public Class FormOdontograma
                 ' by those integer keys.
                 pacienteAlertas = New Hashtable
                 With pacienteAlertas
-                    .Add(1, Epaciente.PacienteAleta1)
-                    .Add(2, Epaciente.PacienteAleta2)
-                    .Add(3, Epaciente.PacienteAleta3)
-                    .Add(4, Epaciente.PacienteAleta4)
+                    .Add(1, Epaciente.PacienteAlerta1)
+                    .Add(2, Epaciente.PacienteAlerta2)
+                    .Add(3, Epaciente.PacienteAlerta3)
+                    .Add(4, Epaciente.PacienteAlerta4)
                 End With
                 ' The minor flag is recomputed only when the patient is loaded, not the guardian.
                 ' Under 18 counts as a minor, so a patient aged 17 is billed to the guardian.
@@ -368,19 +368,19 @@ Partial Public Class FormOdontograma
                     .PacienteProvincia = claseBD.drRegistro("Provincia")
                     .PacienteCorreoE = claseBD.drRegistro("CorreoE")
                     .PacienteFechaN = claseBD.drRegistro("FechaN")
-                    .PacienteAleta1 = claseBD.drRegistro("Alerta1")
-                    .PacienteAleta2 = claseBD.drRegistro("Alerta2")
-                    .PacienteAleta3 = claseBD.drRegistro("Alerta3")
-                    .PacienteAleta4 = claseBD.drRegistro("Alerta4")
+                    .PacienteAlerta1 = claseBD.drRegistro("Alerta1")
+                    .PacienteAlerta2 = claseBD.drRegistro("Alerta2")
+                    .PacienteAlerta3 = claseBD.drRegistro("Alerta3")
+                    .PacienteAlerta4 = claseBD.drRegistro("Alerta4")
                     .PacienteTutorId = claseBD.drRegistro("TutorId")
                     .PacienteCuentaId = claseBD.drRegistro("CuentaId")
                 End With
                 tutorAlertas = New Hashtable
                 With tutorAlertas
-                    .Add(1, Etutor.PacienteAleta1)
-                    .Add(2, Etutor.PacienteAleta2)
-                    .Add(3, Etutor.PacienteAleta3)
-                    .Add(4, Etutor.PacienteAleta4)
+                    .Add(1, Etutor.PacienteAlerta1)
+                    .Add(2, Etutor.PacienteAlerta2)
+                    .Add(3, Etutor.PacienteAlerta3)
+                    .Add(4, Etutor.PacienteAlerta4)
                 End With
             End If
             Return True

@@ -115,10 +115,10 @@ Public Class FormPaciente
             If Not IsDBNull(fila("FechaN")) Then .PacienteFechaN = CDate(fila("FechaN"))
             .PacienteProfesion = fila("Profesion").ToString
             .PacienteNotas = fila("Notas").ToString
-            .PacienteAleta1 = fila("Alerta1").ToString
-            .PacienteAleta2 = fila("Alerta2").ToString
-            .PacienteAleta3 = fila("Alerta3").ToString
-            .PacienteAleta4 = fila("Alerta4").ToString
+            .PacienteAlerta1 = fila("Alerta1").ToString
+            .PacienteAlerta2 = fila("Alerta2").ToString
+            .PacienteAlerta3 = fila("Alerta3").ToString
+            .PacienteAlerta4 = fila("Alerta4").ToString
             .PacienteMovil = fila("Movil").ToString
             .PacienteSexo = fila("Sexo").ToString
             .PacienteCorreoConsentimiento = CBool(fila("CorreoConsentimiento"))
@@ -154,7 +154,7 @@ Public Class FormPaciente
             ComboBoxMedico.SelectedValue = .PacienteMedicoId
             LabelTutor.Text = If(.PacienteTutorId = 0, "", ObtenerNombreTutor(.PacienteTutorId))
             TextBoxAntecedentes.Text = .PacienteAntecedentes
-            ActualizaAlerta1(.PacienteAleta1)
+            ActualizaAlerta1(.PacienteAlerta1)
             LabelId.Text = If(.PacienteCp = 0, "NUEVO", .PacienteCp.ToString)
             Me.Text = If(.PacienteCp = 0, "Nuevo paciente", String.Format("Paciente: {0}, {1}", .PacienteApellidos, .PacienteNombre))
             LabelCuenta.Text = If(.PacienteCuentaId = 0, "SIN CUENTA", .PacienteCuentaId.ToString)
@@ -277,7 +277,7 @@ Public Class FormPaciente
     ''' Called by FormPacienteAlertas on the open record "Paciente{cp}" after the alerts were edited elsewhere.
     ''' </summary>
     Public Sub ActualizaAlerta1(alerta As String)
-        ClasePaciente.EntidadPaciente.PacienteAleta1 = alerta
+        ClasePaciente.EntidadPaciente.PacienteAlerta1 = alerta
         LabelAlerta1.Text = alerta
         LabelAlerta1.BackColor = If(String.IsNullOrEmpty(alerta), Me.BackColor, Color.Red)
     End Sub
@@ -288,13 +288,13 @@ Public Class FormPaciente
 
     Private Sub ButtonAlertas_Click(sender As Object, e As EventArgs) Handles ButtonAlertas.Click
         Dim paciente As ClassEntidadPaciente = ClasePaciente.EntidadPaciente
-        Dim alertas As New Hashtable From {{1, paciente.PacienteAleta1}, {2, paciente.PacienteAleta2}, {3, paciente.PacienteAleta3}, {4, paciente.PacienteAleta4}}
+        Dim alertas As New Hashtable From {{1, paciente.PacienteAlerta1}, {2, paciente.PacienteAlerta2}, {3, paciente.PacienteAlerta3}, {4, paciente.PacienteAlerta4}}
         Using formAlertas As New FormPacienteAlertas With {.pacienteCp = paciente.PacienteCp, .pacienteNombre = NombreCompleto(), .htAlertas = alertas, .modo = True}
             formAlertas.ShowDialog()
             If formAlertas.seGrabo Then
-                paciente.PacienteAleta2 = CStr(alertas(2))
-                paciente.PacienteAleta3 = CStr(alertas(3))
-                paciente.PacienteAleta4 = CStr(alertas(4))
+                paciente.PacienteAlerta2 = CStr(alertas(2))
+                paciente.PacienteAlerta3 = CStr(alertas(3))
+                paciente.PacienteAlerta4 = CStr(alertas(4))
                 ActualizaAlerta1(CStr(alertas(1)))
                 SeGrabo = True
             End If

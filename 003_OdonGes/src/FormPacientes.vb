@@ -657,13 +657,13 @@ Public Class FormPacientes
                 .PacienteMovil = Convert.ToString(Dgv.CurrentRow.Cells("Movil").Value)
                 If Not IsDBNull(Dgv.CurrentRow.Cells("AseguradoraId").Value) Then .PacienteAseguradoraId = CInt(Dgv.CurrentRow.Cells("AseguradoraId").Value)
                 .PacienteMedicoId = CInt(Dgv.CurrentRow.Cells("MedicoId").Value)
-                .PacienteAleta1 = Convert.ToString(Dgv.CurrentRow.Cells("Alerta1").Value)
+                .PacienteAlerta1 = Convert.ToString(Dgv.CurrentRow.Cells("Alerta1").Value)
                 If Not IsDBNull(Dgv.CurrentRow.Cells("TutorId").Value) Then .PacienteTutorId = CInt(Dgv.CurrentRow.Cells("TutorId").Value)
             End With
 
             ' The alert is shown before closing so it appears before the appointment is captured.
-            If Not String.IsNullOrEmpty(Epaciente.PacienteAleta1) Then
-                MessageBox.Show(String.Format("{0}, {1}" & vbCrLf & "{2}", Epaciente.PacienteApellidos, Epaciente.PacienteNombre, Epaciente.PacienteAleta1), "ALERTA PACIENTE", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            If Not String.IsNullOrEmpty(Epaciente.PacienteAlerta1) Then
+                MessageBox.Show(String.Format("{0}, {1}" & vbCrLf & "{2}", Epaciente.PacienteApellidos, Epaciente.PacienteNombre, Epaciente.PacienteAlerta1), "ALERTA PACIENTE", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
 
 
