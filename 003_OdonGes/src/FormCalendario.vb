@@ -37,8 +37,8 @@ Public Class FormCalendario
     ''' </summary>
     Private Sub Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click, Button10.Click, Button11.Click, Button12.Click, Button13.Click, Button14.Click, Button15.Click, Button16.Click, Button17.Click, Button18.Click, Button19.Click, Button2.Click, Button20.Click, Button21.Click, Button22.Click, Button23.Click, Button24.Click, Button25.Click, Button26.Click, Button27.Click, Button28.Click, Button29.Click, Button3.Click, Button30.Click, Button31.Click, Button32.Click, Button33.Click, Button34.Click, Button35.Click, Button36.Click, Button37.Click, Button38.Click, Button39.Click, Button4.Click, Button40.Click, Button41.Click, Button42.Click, Button5.Click, Button6.Click, Button7.Click, Button8.Click, Button9.Click
 
-        Dim BotonPulsado As ComponentModel.Component = DirectCast(sender, Button)
-        _dia = CType(DirectCast(BotonPulsado, Button).Text, Integer)
+        Dim BotonPulsado As Button = DirectCast(sender, Button)
+        _dia = CType(BotonPulsado.Text, Integer)
         ' Builds the date as a d/m/yyyy string, so the conversion relies on a day-first culture.
         _fecha = CType(String.Format("{0}/{1}/{2}", _dia.ToString, _mes.ToString, _año.ToString), Date)
 
@@ -49,7 +49,7 @@ Public Class FormCalendario
             End If
         End If
 
-        BotonAnt = DirectCast(BotonPulsado, Button)
+        BotonAnt = BotonPulsado
 
     End Sub
 

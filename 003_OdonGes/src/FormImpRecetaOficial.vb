@@ -188,7 +188,7 @@ FinObtencionRutas:
                 sw.WriteLine("<medicamento>")
                 sw.WriteLine("<nombremedicamento>" & System.Security.SecurityElement.Escape(row.Cells("Medicamento").Value.ToString) & "</nombremedicamento>")
                 If Not row.Cells("Nº envases").Value Is Nothing Then
-                    sw.WriteLine("<numeroenvases>" & System.Security.SecurityElement.Escape(CStr(row.Cells("Nº envases").Value.ToString)) & "</numeroenvases>")
+                    sw.WriteLine("<numeroenvases>" & System.Security.SecurityElement.Escape(row.Cells("Nº envases").Value.ToString) & "</numeroenvases>")
                 End If
                 If Not row.Cells("Duración Tratamiento").Value Is Nothing Then
                     sw.WriteLine("<duraciontratamiento>" & System.Security.SecurityElement.Escape(row.Cells("Duración Tratamiento").Value.ToString) & "</duraciontratamiento>")

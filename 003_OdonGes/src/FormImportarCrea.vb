@@ -408,8 +408,8 @@ Public Class FormImportarCrea
                     For Each dr As DataRow In tFinal.Rows
                         ob2.comandoSql = "UPDATE CLIENTES SET IdAppVinculada=@pIdAppVinculada WHERE Id=@pId"
                         ob2.listaParametros = New Dictionary(Of String, Object)
-                        CType(ob2.listaParametros, Dictionary(Of String, Object)).Add("@pIdAppVinculada", CInt(dr.Item("IdPaciente")))
-                        CType(ob2.listaParametros, Dictionary(Of String, Object)).Add("@pId", CInt(dr.Item("CuentaID")))
+                        ob2.listaParametros.Add("@pIdAppVinculada", CInt(dr.Item("IdPaciente")))
+                        ob2.listaParametros.Add("@pId", CInt(dr.Item("CuentaID")))
 
                         If contador = 1 Then
                             ob2.respComando = ob2.EjecutarComandoConTrasaccion(True, False, True, False, False, "")

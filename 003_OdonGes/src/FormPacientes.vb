@@ -432,7 +432,7 @@ Public Class FormPacientes
         If filtro <> "Todos" Then
             ' Removing % keeps users from widening the LIKE pattern. For example, "%ab" becomes
             ' "ab", which then fails the minimum length.
-            cadenaBuscar = CStr(TextBoxApellidos.Text.Trim.Replace("%", "")) 'Quitamos carácter de borrado para búsquedas
+            cadenaBuscar = TextBoxApellidos.Text.Trim.Replace("%", "") 'Quitamos carácter de borrado para búsquedas
             ' ID and HC are exact numeric matches, so 1 or 2 digits are allowed there.
             If cadenaBuscar.Length > 0 And cadenaBuscar.Length < 3 Then
                 'Controlamos que se usen más de 2 caracteres en cadena de búsqueda quitando ID, HC 
@@ -449,7 +449,7 @@ Public Class FormPacientes
 
         Select Case filtro
             Case "Apellidos"
-                nombre = CStr(TextBoxNombre.Text.Trim.Replace("%", "")) 'Quitamos carácter de borrado para búsquedas
+                nombre = TextBoxNombre.Text.Trim.Replace("%", "") 'Quitamos carácter de borrado para búsquedas
                 'Controlamos que haya más de 2 caracteres en el nombre
                 Select Case nombre.Length
                     ' A 1- or 2-character name is dropped with a warning and the search runs on
@@ -689,7 +689,7 @@ Public Class FormPacientes
         For Each f As Form In FormMain.MdiChildren
             ' The window name "Odontograma{cp}" is the key used to reuse an open odontogram for
             ' the same patient.
-            If f.Name = String.Format("Odontograma{0}", CStr(Dgv.CurrentRow.Cells("cp").Value.ToString)) Then
+            If f.Name = String.Format("Odontograma{0}", Dgv.CurrentRow.Cells("cp").Value.ToString) Then
                 f.WindowState = FormWindowState.Normal
                 f.BringToFront()
                 Me.Cursor = Cursors.Default
@@ -699,7 +699,7 @@ Public Class FormPacientes
 
         Dim fodonto As New FormOdontograma
         'Nombre
-        fodonto.Name = String.Format("Odontograma{0}", CStr(Dgv.CurrentRow.Cells("cp").Value.ToString))
+        fodonto.Name = String.Format("Odontograma{0}", Dgv.CurrentRow.Cells("cp").Value.ToString)
         'ID paciente
         fodonto.Paciente = Dgv.CurrentRow.Cells("Apellidos").Value.ToString & ", " & Dgv.CurrentRow.Cells("Nombre").Value.ToString
         fodonto.PacienteId = CInt(Dgv.CurrentRow.Cells("cp").Value)
