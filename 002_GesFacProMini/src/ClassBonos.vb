@@ -14,12 +14,11 @@ Public Class ClassBonos
     Public Function PasarLineasTabla(ByVal grid As DataGridView) As Boolean
         Dim result As Boolean
         Try
-            Dim tabla As New DataTable
+            Dim tabla As DataTable
             ' Clone copies the column layout of BONOS_DETALLE without its rows, so Detalle always
             ' starts empty and is rebuilt only from the grid. Returns False, with the error
             ' logged, if a cell is missing or holds a value its column rejects.
             tabla = DScomun.Tables("BONOS_DETALLE").Clone
-            Me.Bono.Detalle = New DataTable
 
             Me.Bono.Detalle = tabla
 

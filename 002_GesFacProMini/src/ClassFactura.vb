@@ -60,7 +60,7 @@ Public Class ClassFactura
 
         Try
             Dim row As DataRow = Nothing
-            Dim dt As New DataTable
+            Dim dt As DataTable
             ' Clone copies only the columns and constraints, so each call starts from an empty
             ' table.
             dt = DScomun.Tables("LINEAS_FACTURA").Clone

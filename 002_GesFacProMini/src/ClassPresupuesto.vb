@@ -31,7 +31,7 @@ Public Class ClassPresupuesto
         Try
             Dim concepto As String = ""
             Dim drLineaDoc As DataRow = Nothing
-            Dim oTableNueva As New DataTable
+            Dim oTableNueva As DataTable
 
             ' Clone copies only the schema, so the new table starts empty with the same columns as
             ' LINEAS_PRESUPUESTO.

@@ -178,8 +178,7 @@ Public Class FormBonoVenta
         Try
             With Dgv
                 Dim i As Integer = .Rows.Add
-                Dim l As New DataGridViewRow
-                l = .Rows.Item(i)
+                Dim l As DataGridViewRow = .Rows.Item(i)
                 l.Cells("Id").Value = item.Id
                 l.Cells("IdItem").Value = item.IdItem
                 l.Cells("Item").Value = item.Item

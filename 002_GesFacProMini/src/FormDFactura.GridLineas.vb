@@ -158,8 +158,7 @@ Partial Public Class FormDFactura
             Dim _grid As DataGridView = DgvLineas
             Dim _renglon As Integer = 0
             _renglon = _grid.Rows.Add()
-            Dim _dgvRow As New DataGridViewRow
-            _dgvRow = _grid.Rows(_renglon)
+            Dim _dgvRow As DataGridViewRow = _grid.Rows(_renglon)
 
             _dgvRow.Cells("Id").Value = cLinea.Id
             _dgvRow.Cells("IdDocumento").Value = cFactura.entidad.Id

@@ -404,7 +404,7 @@ Public Class FormDPresupuesto
         Dim auxNombreCliente = cPresupuesto.entidad.Cliente
         Dim auxTipoPVPCliente = clienteTipoPVP
         Dim auxDtoDoc = cPresupuesto.entidad.PorDescuento
-        Dim auxTitular As New ClassEntidadCliente
+        Dim auxTitular As ClassEntidadCliente
         ' Keeps the previous holder object so the error path can put it back.
         auxTitular = cPresupuesto.entidadTitular
 

@@ -1045,8 +1045,7 @@ Public Module ModuleMain
     Public Function CargarTiposDocumento() As Boolean
         Dim flag As Boolean = False
         dicTiposDocumentos = New Dictionary(Of Integer, String)
-        Dim miT As New DataTable
-        miT = cDatos.ObtenerTabla("GESTION_DOCUMENTAL_TIPOS", True, True, "", "")
+        Dim miT As DataTable = cDatos.ObtenerTabla("GESTION_DOCUMENTAL_TIPOS", True, True, "", "")
         If miT Is Nothing Then
             Return False
         End If

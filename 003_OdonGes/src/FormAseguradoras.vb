@@ -85,7 +85,7 @@ Public Class FormAseguradoras
     End Sub
 
     Private Sub SalvarDatos()
-        Dim dtCambios As New DataTable
+        Dim dtCambios As DataTable
 
         ' Mono leaves the row being edited in the grid outside the table until it is ended
         Dgv.EndEdit() : Me.BindingContext(Dgv.DataSource).EndCurrentEdit()

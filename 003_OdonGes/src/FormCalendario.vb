@@ -91,7 +91,7 @@ Public Class FormCalendario
             Dim rectangulo As New Rectangle(AnchuraGrafica - AnchuraBarra - 1, 1, AnchuraBarra, TamañoGrafica)
             e.Graphics.FillRectangle(Brushes.Lime, rectangulo)
 
-            Dim dicOcupacionDia As New Dictionary(Of String, Integer)
+            Dim dicOcupacionDia As Dictionary(Of String, Integer)
 
             ' Tag holds the day as text. CInt turns it into the Integer key used in
             ' htOcupacionMes, so both sides must stay Integer for the Hashtable lookup to match.
@@ -452,7 +452,7 @@ Public Class FormCalendario
         Dim dias As Integer = DateTime.DaysInMonth(fechaEntrada.Year, fechaEntrada.Month)
         Dim fechaSalida As Date = DateAdd(DateInterval.Day, dias - 1, fechaEntrada)
 
-        Dim tCitasSemana As New DataTable
+        Dim tCitasSemana As DataTable
         Dim Filtro As String = ""
         Dim par As New Dictionary(Of String, Object)
         Dim BD As New ClassBD
@@ -484,7 +484,7 @@ Public Class FormCalendario
         Dim dias As Integer = DateTime.DaysInMonth(fechaEntrada.Year, fechaEntrada.Month)
         Dim fechaSalida As Date = DateAdd(DateInterval.Day, dias - 1, fechaEntrada)
 
-        Dim tCitasSemana As New DataTable
+        Dim tCitasSemana As DataTable
         Dim Filtro As String = ""
         Dim par As New Dictionary(Of String, Object)
         Dim BD As New ClassBD

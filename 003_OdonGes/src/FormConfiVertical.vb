@@ -226,7 +226,7 @@ Public Class FormConfiVertical
 
     Private Sub FormConfiVertical_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
-        Dim tRegistrosEditados As New DataTable
+        Dim tRegistrosEditados As DataTable
         ' Mono leaves the row being edited in the grid outside the table until it is ended
         Dgv.EndEdit() : Me.BindingContext(Dgv.DataSource).EndCurrentEdit()
         ' GetChanges returns Nothing when nothing was edited, and the next check covers that.

@@ -100,7 +100,7 @@ Public Class FormGesDocTipos
 
     Private Sub SalvarDatos()
         'Guardamos los cambios realizados en el DataTable
-        Dim dtaCambios As New Data.DataTable
+        Dim dtaCambios As Data.DataTable
         ' Mono leaves the row being edited in the grid outside the table until it is ended
         Dgv.EndEdit() : Me.BindingContext(Dgv.DataSource).EndCurrentEdit()
         ' and binds the grid's empty new row to it as well, also while the table is reloaded: only the rows typed are

@@ -775,8 +775,7 @@ Public Class FormMain
         For Each FormHijo In Me.MdiChildren
             If FormHijo.Name = "LOCALIZADOR_CITAS" Then
 
-                Dim formBuscador As New FormBuscadorCitas
-                formBuscador = FormHijo
+                Dim formBuscador As FormBuscadorCitas = FormHijo
                 'Si está abierto cargo el childform con el foco
                 If formBuscador.WindowState = FormWindowState.Minimized Then formBuscador.WindowState = FormWindowState.Normal
 

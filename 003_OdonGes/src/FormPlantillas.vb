@@ -40,8 +40,7 @@ Public Class FormPlantillas
     End Sub
     Public Sub ActualizarPlantillas()
         ' actualizar la tabla de plantillas
-        Dim tabla As New DataTable
-        tabla = claseBD.ObtenerTabla(ccMain, "V_PLANTILLAS", False, False, "")
+        Dim tabla As DataTable = claseBD.ObtenerTabla(ccMain, "V_PLANTILLAS", False, False, "")
         DgvPlantillas.DataSource = tabla
         ' Binding a new table regenerates the columns, so the grid needs formatting again.
         gridFormateada = False

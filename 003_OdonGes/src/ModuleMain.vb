@@ -456,8 +456,7 @@ Module ModuleMain
         Dim elDiccionario As Hashtable = Nothing
 
         dicEstados = New Dictionary(Of Integer, Hashtable)
-        Dim tEstado As New DataTable
-        tEstado = claseBD.ObtenerTabla(ccMain, "ESTADOS_LEYENDAS", True, True, "Numero")
+        Dim tEstado As DataTable = claseBD.ObtenerTabla(ccMain, "ESTADOS_LEYENDAS", True, True, "Numero")
 
         If tEstado IsNot Nothing Then
             ' Rows are read from DScomun's ESTADOS_LEYENDAS table, not from the returned tEstado.
@@ -1336,7 +1335,7 @@ ErrorTecla:
     ''' </summary>
     Public Function ComprobarIntervaloLibreCita(ByVal titularId As Integer, ByVal fecha As Date, ByVal hora1 As String, ByVal hora2 As String, ByVal citaId As Integer) As Boolean
 
-        Dim laConsulta As New DataTable
+        Dim laConsulta As DataTable
         Dim laClase As New ClassBD
 
         Try
@@ -1474,8 +1473,7 @@ ErrorTecla:
 
         dicTiposDocumentos = New Dictionary(Of Integer, String)
 
-        Dim tGdoc As New DataTable
-        tGdoc = claseBD.ObtenerTabla(ccMain, "GESTION_DOCUMENTAL_TIPOS", True, True, "")
+        Dim tGdoc As DataTable = claseBD.ObtenerTabla(ccMain, "GESTION_DOCUMENTAL_TIPOS", True, True, "")
 
         If tGdoc IsNot Nothing Then
             For Each fila As DataRow In DScomun.Tables("GESTION_DOCUMENTAL_TIPOS").Rows
@@ -1511,8 +1509,7 @@ ErrorTecla:
 
         dicParametros = New Dictionary(Of Integer, String)
 
-        Dim tGdoc As New DataTable
-        tGdoc = claseBD.ObtenerTabla(ccMain, "CONSENTIMIENTO_TXT_PARAMETROS", True, True, "")
+        Dim tGdoc As DataTable = claseBD.ObtenerTabla(ccMain, "CONSENTIMIENTO_TXT_PARAMETROS", True, True, "")
 
         If tGdoc IsNot Nothing Then
             For Each fila As DataRow In DScomun.Tables("CONSENTIMIENTO_TXT_PARAMETROS").Rows
