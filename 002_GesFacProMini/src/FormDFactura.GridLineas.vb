@@ -536,7 +536,6 @@ Partial Public Class FormDFactura
                      "No se puede editar esta línea, sólo borrarla." & ControlChars.NewLine & _
                      "¿Desea borrar la aplicación de saldo de tarjeta regalo?", "Comprobaciones", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                         'calcular el importe de la línea
-                        Dim _importeLineaNeto As Single = Abs(cLinea.Importe)
                         If Not BorrarLineaGrid() Then Mensajin("NO SE HA PODIDO ELIMINAR LA LÍNEA", True)
                     End If
                     ReseteaLinea()

@@ -329,7 +329,6 @@ Partial Public Class FormDFactura
         Me.Cursor = Cursors.WaitCursor
         Dim resultado As Boolean = False
         Dim operacionCorrecta As Boolean = False
-        Dim dgv As DataGridView = DgvLineas
 
         Dim eliminado As Boolean = False
 

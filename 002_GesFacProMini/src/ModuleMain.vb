@@ -301,7 +301,6 @@ Public Module ModuleMain
         Dim Xreader As XmlTextReader
         Dim respBBDD As String = ""
         Dim respCarpetaBackupBBDD As String = ""
-        Dim respUsuarioPorDefecto As String = ""
 
         Xreader = New XmlTextReader(carpetaLocal + archivoSetup)
         ' With no resolver, the reader does not fetch any external DTD or entity that the file
@@ -625,7 +624,6 @@ Public Module ModuleMain
 
     Public Function CargaFormas() As Boolean
         '1.- CARGAR LA TABLA DE FORMAS
-        Dim miT As New DataTable
         cDatos.comandoSql = "SELECT * FROM FORMAS"
         If cDatos.EjecutarConsulta("COMUN", "FORMAS", True, "") Is Nothing Then
             Return False
@@ -637,7 +635,6 @@ Public Module ModuleMain
 
     Public Function CargaFamilias() As Boolean
         '1.- CARGAR LAS TABLAS DE FAMILIAS Y SUBFAMILIAS
-        Dim miT As New DataTable
         cDatos.comandoSql = "SELECT * FROM FAMILIAS"
         If cDatos.EjecutarConsulta("COMUN", "FAMILIAS", True, "") Is Nothing Then
             Return False
@@ -748,7 +745,6 @@ Public Module ModuleMain
 
     Public Function CargaAlmacenes() As Boolean
         '1.- CARGAR LA TABLA DE ALMACENES
-        Dim miT As New DataTable
         cDatos.comandoSql = "SELECT * FROM ALMACENES"
         If cDatos.EjecutarConsulta("COMUN", "ALMACENES", True, "") Is Nothing Then
             Return False
@@ -768,7 +764,6 @@ Public Module ModuleMain
 
     Public Function CargaProveedores() As Boolean
         '1.- CARGAR LA TABLA DE PROVEEDORES
-        Dim miT As New DataTable
         cDatos.comandoSql = "SELECT * FROM PROVEEDORES"
         If cDatos.EjecutarConsulta("COMUN", "PROVEEDORES", True, "") Is Nothing Then
             Return False
@@ -778,7 +773,6 @@ Public Module ModuleMain
 
     Public Function CargaTPVs() As Boolean
         '1.- CARGAR LA TABLA DE TPVS
-        Dim miT As New DataTable
         cDatos.comandoSql = "SELECT * FROM TPVS"
         If cDatos.EjecutarConsulta("COMUN", "TPVS", True, "") Is Nothing Then
             Return False
@@ -807,7 +801,6 @@ Public Module ModuleMain
     End Function
 
     Public Function GenerarListaEmpresaImpresionDocumentos() As Boolean
-        Dim flag As Boolean = False
 
         ' Select never returns Nothing. With no DATOS EMPRESA rows the empty array gives False,
         ' and startup stops.

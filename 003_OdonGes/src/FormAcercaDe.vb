@@ -15,7 +15,6 @@ Public Class FormAcercaDe
         ' pone web
         LinkLabel1.Text = miEmpresaWeb
 
-        Dim fich As New System.IO.FileInfo(System.Windows.Forms.Application.ExecutablePath)
         ' pone versión
         LabVer.Text = "Versión: " & Me.ProductVersion
 

@@ -86,7 +86,6 @@ Public Class FormCalendario
             Dim NumHuecosTotales As Integer = 0
             Dim NumHuecosOcupados As Integer = 0
             Dim NumHuecosLibres As Integer = 0
-            Dim porcentajeTotHuecos As Integer = 0
 
             Dim rectangulo As New Rectangle(AnchuraGrafica - AnchuraBarra - 1, 1, AnchuraBarra, TamañoGrafica)
             e.Graphics.FillRectangle(Brushes.Lime, rectangulo)

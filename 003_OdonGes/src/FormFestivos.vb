@@ -166,8 +166,6 @@ Public Class FormFestivos
         Dim dDesde As Date = DateTimePicker1.Value.ToShortDateString
         Dim dHasta As Date = DateTimePicker2.Value.ToShortDateString
 
-        Dim insertar As Boolean = False
-
         ' This is only a warning. Answering Yes still inserts past dates.
         If dHasta < Today Then
             If MessageBox.Show("Está introduciendo valores de fecha ya pasados." & vbCrLf & "¿Desea continuar de todas formas?", "Fecha anterior a la actual", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then

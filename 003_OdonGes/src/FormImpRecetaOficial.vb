@@ -93,7 +93,6 @@ Public Class FormImpRecetaOficial
     ''' searches again.
     ''' </summary>
     Private Sub ObtenerRutaRecetator()
-        Dim nombreImpresora As String = puestoImpresoraRecetas
 
         If UsuarioApp.RecetatorEnPrograma Then
             ' Trabajamos RecetatorUSB en carpeta local al ordenador

@@ -89,7 +89,6 @@ Public Class FormImportarCrea
                         tFinal.Columns.Add(col)
 
                         Dim obcf As New GesFacProMini.ClassBD
-                        Dim ob As New ClassBD
                         obcf.comandoSql = "SELECT Id, Nif, NombreRazon, Telefono, Movil, Direccion, Localidad, Provincia, Postal, Provincia, Correo, Activo FROM CLIENTES"
                         Using dt As DataTable = obcf.EjecutarConsulta("", "", False, "")
                             If Not dt Is Nothing AndAlso dt.Rows.Count > 0 Then

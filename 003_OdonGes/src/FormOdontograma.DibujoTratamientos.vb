@@ -689,7 +689,6 @@ Partial Public Class FormOdontograma
         If IsNothing(coordenadasAreaStr) Then Return 0
         If coordenadasAreaStr = "" Then Return 0
 
-        Dim Fuente As New Font("arial", 20, FontStyle.Bold)
         Dim invertido As Integer = 0
         ' invertido is both the mirror base and the flag. Nonzero means an upper tooth, and each y
         ' is mapped to Height - 1 - y, as in the amputation lines.

@@ -76,7 +76,6 @@ Public Class FormPacienteAlertas
                 ' The patient window is matched by name, e.g. cp 57 gives "Paciente57". It is
                 ' refreshed with the box text whether the save ran, failed or was declined.
                 If frm.Name = "Paciente" & pacienteCp Then
-                    Dim form1 As New FormPaciente
                     CType(frm, FormPaciente).ActualizaAlerta1(TextBoxAlerta1.Text)
                 End If
             Next

@@ -150,13 +150,9 @@ Public Class FormReceta
         Dim PosicionY As Single = 0
         Dim Anchura As Single = 0
         Dim Altura As Single = 0
-        Dim pixelesLetra As Single = 0
 
         Dim anchuraLetra As Single = lienzo.MeasureString("A", Letra).Width
         Dim alturaLetra As Single = lienzo.MeasureString("A", Letra).Height
-
-        Dim rellenarY As Boolean = False
-        Dim palabra As String = ""
 
         Anchura = PD.PrinterSettings.DefaultPageSettings.PaperSize.Width 'Coge el ancho de la hoja que se va a imprimir
         Altura = PD.PrinterSettings.DefaultPageSettings.PaperSize.Height
