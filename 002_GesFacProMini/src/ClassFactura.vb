@@ -624,7 +624,7 @@ Public Class ClassFactura
                 ' This undoes InsertarLinea's -2 branch with the same gross figure. AnticipoHaber
                 ' goes down and ImportePendiente goes back up. The matching advance row and cash
                 ' movement are then deleted.
-                If linea.IdArticulo = -2 Then 'aplicacion de anticipo
+                If linea.IdArticulo = -ClassEnumerados.TipoArticulo.AplicacionAnticipos Then 'aplicacion de anticipo
                     ' Example: Importe -100, Impuesto 21 gives 100 × 1.21 = 121 after rounding to
                     ' gNumDecimales. This matches the amount InsertarLinea added.
                     Dim importe As Single = Math.Abs(linea.Importe)
@@ -1139,7 +1139,7 @@ Public Class ClassFactura
                 ' then a movement and an ANTICIPOS_CLIENTES row are written. -5 only raises
                 ' ImportePendiente. Every other code adds the signed net Importe to both
                 ' ImporteFacturado and ImportePendiente.
-                If cLinea.IdArticulo = -2 Then 'aplicacion de anticipo
+                If cLinea.IdArticulo = -ClassEnumerados.TipoArticulo.AplicacionAnticipos Then 'aplicacion de anticipo
                     'actualizar saldos del cliente
                     comandoSql = "UPDATE CLIENTES SET AnticipoHaber=AnticipoHaber+@pAnticipoHaber, ImportePendiente=ImportePendiente-@pImportePendiente WHERE Id=@pId"
                     listaParametros = New Dictionary(Of String, Object)
@@ -2167,7 +2167,7 @@ Public Class ClassFactura
                                 totalArticulo = totalArticulo + importe
                             End If
 
-                        Case -2 'anticipo
+                        Case -ClassEnumerados.TipoArticulo.AplicacionAnticipos 'anticipo
                             importe = Math.Abs(importe)
                             If imp > 0 Then
                                 totalAnticipo = totalAnticipo + CSng(Math.Round(importe + (importe * imp / 100), gNumDecimales))

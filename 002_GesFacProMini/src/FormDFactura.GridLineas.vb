@@ -508,7 +508,7 @@ Partial Public Class FormDFactura
 
             Select Case cLinea.IdArticulo
                 ' Advance-payment line. It can only be deleted.
-                Case -2
+                Case -ClassEnumerados.TipoArticulo.AplicacionAnticipos
                     If MessageBox.Show("Esta es una línea de aplicación de anticipo." _
                                  & ControlChars.NewLine & _
                                  "No se puede editar esta línea, sólo borrarla." & ControlChars.NewLine & _

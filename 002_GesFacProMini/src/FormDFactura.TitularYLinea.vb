@@ -49,7 +49,7 @@ Partial Public Class FormDFactura
                 For Each linea As DataGridViewRow In DgvLineas.Rows
                     ' Any single line with one of these article ids blocks the change; the user
                     ' must delete those lines first.
-                    If CInt(linea.Cells("IdArticulo").Value) = -2 Then
+                    If CInt(linea.Cells("IdArticulo").Value) = -ClassEnumerados.TipoArticulo.AplicacionAnticipos Then
                         Beep()
                         Mensajin("EXISTE APLICACIÓN DE ANTICIPOS. ELIMINE ANTES", True)
                         ' Every early exit disposes the picker and restores the cursor itself,
@@ -509,7 +509,7 @@ Partial Public Class FormDFactura
 
         'Control de Stock. **************************
         'Permitiré que se pueda sacar sin stock para servicios.
-        If cLinea.Tipo = 0 Then
+        If cLinea.Tipo = ClassEnumerados.TipoLinea.EntSal Then
             If cLinea.ControlStock = True And cLinea.Cantidad <> 0 Then
                 Dim cantCalc As Single = 0
 
