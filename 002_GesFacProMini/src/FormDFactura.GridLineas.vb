@@ -101,12 +101,9 @@ Partial Public Class FormDFactura
                         ' Only a merge captured the original quantity and amount, so only a merge
                         ' is put back.
                         If _esModificacion = True Then
-                            Dim _lineaEntrante As ClassEntidadLinea = cLinea
-                            cLinea = cLineaOld
-                            If ActualizarLineaGrid(_cantidadOriginal, _importeOriginal) Then
+                            If RestaurarLineaGrid(_cantidadOriginal, _importeOriginal) Then
                                 CalcularTotal()
                             End If
-                            cLinea = _lineaEntrante
                         End If
                         Exit Function
                     End If
@@ -115,19 +112,13 @@ Partial Public Class FormDFactura
                         If cFactura.ActualizarLinea(cLinea, cLineaOld) = False Then
                             Mensajin("ERROR AL ACTUALIZAR LA LÍNEA", True)
                             If _esModificacion = True Then
-                                Dim _lineaEntrante As ClassEntidadLinea = cLinea
-                                cLinea = cLineaOld
-                                If ActualizarLineaGrid(_cantidadOriginal, _importeOriginal) Then
+                                If RestaurarLineaGrid(_cantidadOriginal, _importeOriginal) Then
                                     CalcularTotal()
                                 End If
-                                cLinea = _lineaEntrante
                             Else
-                                Dim _lineaEntrante As ClassEntidadLinea = cLinea
-                                cLinea = cLineaOld
-                                If ActualizarLineaGrid(cLineaOld.Cantidad, cLineaOld.Importe) Then
+                                If RestaurarLineaGrid(cLineaOld.Cantidad, cLineaOld.Importe) Then
                                     CalcularTotal()
                                 End If
-                                cLinea = _lineaEntrante
                             End If
                             Exit Function
                         Else
@@ -203,6 +194,20 @@ Partial Public Class FormDFactura
         End Try
 
         Return False
+    End Function
+
+    ''' <summary>
+    ''' Writes row indiceLinea back from cLineaOld with the given quantity and amount. cLinea is
+    ''' left as it was.
+    ''' </summary>
+    Private Function RestaurarLineaGrid(cantidad As Single, importe As Single) As Boolean
+        Dim actual As ClassEntidadLinea = cLinea
+        cLinea = cLineaOld
+        Try
+            Return ActualizarLineaGrid(cantidad, importe)
+        Finally
+            cLinea = actual
+        End Try
     End Function
 
     ''' <summary>
