@@ -331,22 +331,14 @@ Public Class FormReceta
                 ' Medicines with "Modo de Empleo" print as "name: mode". The rest print as the
                 ' name alone, each on its own line.
                 If Not String.IsNullOrEmpty(itemMedicamento.Cells("Modo de Empleo").Value.ToString) Then ' Si tiene vía es porque va por vía general en la receta
-                    If String.IsNullOrEmpty(viaNombreMedicamento) Then
-                        viaNombreMedicamento = itemMedicamento.Cells("Nombre Comercial").Value.ToString & ": " & itemMedicamento.Cells("Modo de Empleo").Value.ToString
-                    Else
-                        viaNombreMedicamento = itemMedicamento.Cells("Nombre Comercial").Value.ToString & ": " & itemMedicamento.Cells("Modo de Empleo").Value.ToString
-                    End If
+                    viaNombreMedicamento = itemMedicamento.Cells("Nombre Comercial").Value.ToString & ": " & itemMedicamento.Cells("Modo de Empleo").Value.ToString
                     If TextBox1.Text.Length = 0 Then
                         TextBox1.Text = viaNombreMedicamento
                     Else
                         TextBox1.AppendText(vbCrLf & viaNombreMedicamento)
                     End If
                 Else
-                    If String.IsNullOrEmpty(nombreMedicamento) Then
-                        nombreMedicamento = itemMedicamento.Cells("Nombre Comercial").Value.ToString
-                    Else
-                        nombreMedicamento = itemMedicamento.Cells("Nombre Comercial").Value.ToString
-                    End If
+                    nombreMedicamento = itemMedicamento.Cells("Nombre Comercial").Value.ToString
                     If TextBox1.Text.Length = 0 Then
                         TextBox1.Text = nombreMedicamento
                     Else
