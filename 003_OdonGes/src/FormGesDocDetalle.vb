@@ -349,12 +349,10 @@ Public Class FormGesDocDetalle
                 'Form que se muestra en el maestro
                 Dim form As Form = My.Forms.FormMain.MdiChildren.FirstOrDefault(Function(x) x.GetType() Is formTipo.GetType() AndAlso x.Name = "FormGD" & Me.PacienteId.ToString)
 
+                ' The name check keeps another patient's list from being reloaded.
                 If form IsNot Nothing Then
-                    ' The name check keeps another patient's list from being reloaded.
-                    If form.Name = "FormGD" & Me.PacienteId.ToString Then
-                        Dim formGestDoc As FormGestionDocumental = form
-                        formGestDoc.RecargarDatos()
-                    End If
+                    Dim formGestDoc As FormGestionDocumental = form
+                    formGestDoc.RecargarDatos()
                 End If
             Catch ex As Exception
                 ' Errors here are only logged, so the form still closes.
