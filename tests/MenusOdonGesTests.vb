@@ -153,10 +153,15 @@ Public Class MenusOdonGesTests
     End Sub
 
     <Fact>
-    Public Sub Tratamientos_TrasElPrimerGrupo_UnTratamientoNuevoConSuImagen()
+    Public Sub Tratamientos_SinGrupos_YTrasElPrimerGrupoUnTratamientoNuevoConSuImagenQueSeCorrige()
         pRutaImagenesOdontograma = Unidad & "\Lanletec\Odonges\Imagenes\Odontograma\"
-        Using plantillas As New FormPlantillasTratamientos
+        Using plantillas As New FormPlantillasTratamientos, selector As New FormSeleccionadorTratamiento With {.Fase = 2}
+            ' With no group yet the treatment picker opens for its phase, and editing a group leaves the form usable
+            selector.Show()
+            Assert.Equal("2", selector.LabelFaseSeleccionada.Text)
             plantillas.Show()
+            plantillas.ButtonEditarGrupo.PerformClick()
+            Assert.True(plantillas.ButtonNuevoGrupo.Enabled)
             plantillas.ButtonNuevoGrupo.PerformClick()
             plantillas.TextBoxGrupoCodigo.Text = "PR"
             plantillas.TextBoxGrupoNombre.Text = "Protesis"
@@ -164,16 +169,20 @@ Public Class MenusOdonGesTests
             plantillas.ButtonNuevoTratamiento.PerformClick()
             plantillas.TextBoxTratamientoCodigo.Text = "COR"
             plantillas.TextBoxTratamientoNombre.Text = "Corona"
-            plantillas.TextBoxTratamientoPVP.Text = "350.5"
+            plantillas.TextBoxTratamientoPVP.Text = "1350.5"
             ' The name as the image picker returns it
             plantillas.LabelTratamientoImagen.Text = "CARIES.PNG"
             plantillas.ButtonAceptarTratamiento.PerformClick()
             ' The catalogue image (16x16), not the tile shown for no image or a file not found
             Assert.Equal(New Size(16, 16), plantillas.PicImagen.Image.Size)
+            ' Renamed, its price left as the panel shows it
+            plantillas.ButtonEditarTratamiento.PerformClick()
+            plantillas.TextBoxTratamientoNombre.Text = "Corona metal"
+            plantillas.ButtonAceptarTratamiento.PerformClick()
             plantillas.Close()
         End Using
         Assert.Equal("PR|PROTESIS", Sql("SELECT C_grupo || '|' || Grupo FROM O_TRATAMIENTOS_GRUPOS"))
-        Assert.Equal("COR|CORONA|PR|350.5|CARIES.PNG", Sql("SELECT C_SubGrupo || '|' || SubGrupo || '|' || C_Grupo || '|' || Importe || '|' || C_imagen FROM O_TRATAMIENTOS_SUBGRUPOS"))
+        Assert.Equal("COR|CORONA METAL|PR|1350.5|CARIES.PNG", Sql("SELECT C_SubGrupo || '|' || SubGrupo || '|' || C_Grupo || '|' || Importe || '|' || C_imagen FROM O_TRATAMIENTOS_SUBGRUPOS"))
     End Sub
 
     <Fact>

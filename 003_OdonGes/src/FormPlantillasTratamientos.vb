@@ -726,8 +726,8 @@ Public Class FormPlantillasTratamientos
 
     Private Sub EditarGrupo()
         Dim dgvGrupo As DataGridView = DGVgrupos
-        HabilitarInterfaz("DESHABILITAR")
         If dgvGrupo.SelectedRows.Count > 0 Then
+            HabilitarInterfaz("DESHABILITAR")
             PanelGrupo.Visible = True
             TextBoxGrupoCodigo.Text = dgvGrupo.CurrentRow.Cells("c_grupo").Value.ToString
             TextBoxGrupoNombre.Text = dgvGrupo.CurrentRow.Cells("Grupo").Value.ToString
@@ -1019,10 +1019,10 @@ Public Class FormPlantillasTratamientos
             CodigoTratamientoOld = dgvSubgrupo.CurrentRow.Cells("C_SubGrupo").Value.ToString
             TextBoxTratamientoCodigo.Text = CodigoTratamientoOld
             TextBoxTratamientoNombre.Text = dgvSubgrupo.CurrentRow.Cells("SubGrupo").Value.ToString
-            ' FormatNumber shows two decimals in the current culture, e.g. 12.5 becomes "12,50",
-            ' which the accept step parses back.
-            TextBoxTratamientoPC.Text = FormatNumber(dgvSubgrupo.CurrentRow.Cells("PC").Value.ToString, 2)
-            TextBoxTratamientoPVP.Text = FormatNumber(dgvSubgrupo.CurrentRow.Cells("Importe").Value.ToString, 2)
+            ' FormatNumber shows two decimals in the current culture and no thousands separator,
+            ' e.g. 1234.5 becomes "1234,50", which the accept step parses back.
+            TextBoxTratamientoPC.Text = FormatNumber(dgvSubgrupo.CurrentRow.Cells("PC").Value.ToString, 2, , , TriState.False)
+            TextBoxTratamientoPVP.Text = FormatNumber(dgvSubgrupo.CurrentRow.Cells("Importe").Value.ToString, 2, , , TriState.False)
             ComboBoxTratamientoAmbito.SelectedItem = dgvSubgrupo.CurrentRow.Cells("Ambito").Value
             ' When C_imagen is DBNull, the label keeps the text it had before.
             If Not IsDBNull(dgvSubgrupo.CurrentRow.Cells("C_imagen").Value) Then

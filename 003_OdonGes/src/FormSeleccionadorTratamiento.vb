@@ -313,7 +313,7 @@ Public Class FormSeleccionadorTratamiento
         ' With no groups, the loaded subgroups are emptied too.
         If claseBD.dsBD.Tables("O_TRATAMIENTOS_GRUPOS").Rows.Count = 0 Then
             LabGrupo.Text = ""
-            If claseBD.dsBD.Tables("O_TRATAMIENTOS_SUBGRUPOS").Rows.Count > 0 Then claseBD.dsBD.Tables("O_TRATAMIENTOS_SUBGRUPOS").Clear()
+            If claseBD.dsBD.Tables("O_TRATAMIENTOS_SUBGRUPOS") IsNot Nothing AndAlso claseBD.dsBD.Tables("O_TRATAMIENTOS_SUBGRUPOS").Rows.Count > 0 Then claseBD.dsBD.Tables("O_TRATAMIENTOS_SUBGRUPOS").Clear()
         Else
             ' The first group becomes current so the initial subgroup filter has a code to use.
             DgvGrupos.CurrentCell = DgvGrupos.Rows(0).Cells("c_grupo")
