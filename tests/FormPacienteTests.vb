@@ -160,10 +160,10 @@ Public Class FormPacienteTests
     End Sub
 
     <Fact>
-    Public Sub DosImagenesElegidasEnLaCarpetaDelDialogo_SeGuardanConLaFraseEnImagenesPacientes()
+    Public Sub ImagenesElegidasEnLaCarpetaDelDialogo_UnaDePaleta_SeGuardanConLaFraseEnImagenesPacientes()
         ModuleMain.pConfiguracion("FRASE PARA INCRUSTAR EN FOTOS", "FOTOS", "TEXT", False) = "CLINICA"
         Dim cp As Integer = NuevoPaciente("RUIZ", "EVA", #3/15/1990#)
-        ' The folder the dialog opens in (FormImagenes' RutaImagenesCamara), with two pictures
+        ' The folder the dialog opens in (FormImagenes' RutaImagenesCamara), with two photos
         Dim carpetaDialogo As String = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures)
         Directory.CreateDirectory(carpetaDialogo)
         Dim fotos As String() = {"foto " & Guid.NewGuid.ToString("N"), "foto " & Guid.NewGuid.ToString("N")}
@@ -173,14 +173,19 @@ Public Class FormPacienteTests
                 azul.Save(Path.Combine(carpetaDialogo, foto & ".jpg"), Drawing.Imaging.ImageFormat.Jpeg)
             End Using
         Next
+        ' and a palette PNG
+        Dim paleta As String = "paleta" & Guid.NewGuid.ToString("N")
+        Using indexada As New Drawing.Bitmap(400, 300, Drawing.Imaging.PixelFormat.Format8bppIndexed)
+            indexada.Save(Path.Combine(carpetaDialogo, paleta & ".png"), Drawing.Imaging.ImageFormat.Png)
+        End Using
         Using ficha As FormPaciente = AbrirFicha(cp), imagenes As FormImagenes = Mostrar(ficha.NuevasImagenes())
-            ' In the dialog, both names typed in its file name box, then Open
+            ' In the dialog, the three names typed in its file name box, then Open
             Dim control = Function(nombre As String) CType(GetType(FileDialog).GetField(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(imagenes.OpenFileDialog1), Windows.Forms.Control)
             Dim reloj As New Windows.Forms.Timer With {.Interval = 100}
             AddHandler reloj.Tick, Sub()
                                        If Not control("openSaveButton").Visible Then Return
                                        reloj.Dispose()
-                                       control("fileNameComboBox").Text = String.Join(" ", fotos.Select(Function(foto) """" & foto & ".jpg"""))
+                                       control("fileNameComboBox").Text = String.Join(" ", fotos.Select(Function(foto) """" & foto & ".jpg""")) & " """ & paleta & ".png"""
                                        CType(control("openSaveButton"), Windows.Forms.Button).PerformClick()
                                    End Sub
             reloj.Start()
@@ -189,6 +194,8 @@ Public Class FormPacienteTests
             Pulsar(imagenes.BtnAceptarNuevo)
         End Using
         Dim pacientes As String = Path.Combine(Unidad, "Lanletec", "Odonges", "Imagenes", "Pacientes")
+        Assert.True(File.Exists(Path.Combine(pacientes, String.Format("DGI_EVARUIZ_{0}_{1}.png", cp, paleta))))
+        File.Delete(Path.Combine(carpetaDialogo, paleta & ".png"))
         For Each foto As String In fotos
             Dim guardada As String = String.Format("EVARUIZ_{0}_{1}.jpg", cp, foto.Replace(" ", ""))
             Assert.Equal(1L, Valor("SELECT COUNT(*) FROM IMAGENES WHERE Cp=@p1 AND TABLA='TODAS' AND Nombre='DGI_" & guardada & "'", cp))

@@ -207,6 +207,7 @@ Public Class FormImagenes
             ' The counter starts at 1 for a freshly loaded photo, so zoom in is then allowed twice
             ' (4x) and zoom out four times (1/16).
             zoom = 1
+            fs.Position = 0
             PicImagen.Image = Image.FromStream(fs)
             fs.Close()
             PicImagen.Top = PanUp.Height
@@ -707,6 +708,8 @@ Public Class FormImagenes
                 If claseBD.respComando > 0 Then
                     'Procesar VS No procesar
                     Dim imagen As Bitmap = Bitmap.FromFile(RutaYfichero)
+                    ' A palette image takes no Graphics: the caption is drawn on a full-colour copy.
+                    If (imagen.PixelFormat And Imaging.PixelFormat.Indexed) <> 0 Then imagen = New Bitmap(imagen)
                     Dim graDibujo As Graphics = Graphics.FromImage(imagen)
                     Dim coordInscr As Point
                     ' Positions: 1 top left, 2 top right, 3 bottom right, 4 bottom left; any other
