@@ -43,18 +43,21 @@ Public Class MensajeriaTests
             mensajeria.ButtonEnviar.PerformClick()
             Assert.Equal("TODOS|PUESTO1|DR. DEMO|a todos", Encoding.UTF8.GetString(escucha.Receive(remoto)))
         End Using
+        ' Two messages close together both show within seconds
         Using otroPuesto As New UdpClient
-            Dim mensaje As Byte() = Encoding.UTF8.GetBytes("PUESTO1|PUESTO2|RECEPCION|buenos días")
-            otroPuesto.Send(mensaje, mensaje.Length, New IPEndPoint(IPAddress.Loopback, 59900))
+            For Each texto In {"buenos días", "sala 2 libre"}
+                Dim mensaje As Byte() = Encoding.UTF8.GetBytes("PUESTO1|PUESTO2|RECEPCION|" & texto)
+                otroPuesto.Send(mensaje, mensaje.Length, New IPEndPoint(IPAddress.Loopback, 59900))
+            Next
         End Using
-        ' The form reads its socket every 5 seconds.
-        Dim limite As Date = Now.AddSeconds(8)
-        Do Until mensajeria.RichTextBox1.Text.Contains("PUESTO2 - RECEPCION >> buenos días") OrElse Now > limite
+        Dim limite As Date = Now.AddSeconds(3)
+        Do Until mensajeria.RichTextBox1.Text.Contains("PUESTO2 - RECEPCION >> sala 2 libre") OrElse Now > limite
             Application.DoEvents()
         Loop
         mensajeria.OrdenCierreMDI = True
         mensajeria.Close()
         Assert.Contains("PUESTO2 - RECEPCION >> buenos días", mensajeria.RichTextBox1.Text)
+        Assert.Contains("PUESTO2 - RECEPCION >> sala 2 libre", mensajeria.RichTextBox1.Text)
     End Sub
 End Class
 

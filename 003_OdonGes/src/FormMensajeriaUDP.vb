@@ -361,7 +361,7 @@ Public Class FormMensajeriaUDP
                 MsgBox(ex.Message)
             End Try
 
-            Thread.Sleep(5000)
+            Thread.Sleep(100)
         End While
     End Sub
 
