@@ -98,6 +98,30 @@ Public Class FacturacionOdonGesTests
     End Sub
 
     <Fact>
+    Public Sub LosClientesDeFacturacion_UnaImportacionQueFallaNoBorraLosPacientes_YEnUnaTablaVaciaEntran()
+        Dim cliente As New GesFacProMini.ClassClientes
+        cliente.entidad.NombreRazon = "PEREZ LOPEZ ANA"
+        Assert.True(cliente.InsertarCliente())
+        Dim pacientes As Object = Valor("SELECT COUNT(*) FROM PACIENTES")
+        Using importar As New FormImportarCrea
+            importar.Show()
+            importar.RadioButton2.Checked = True
+            importar.Button1.PerformClick()
+            Dim lista As DataTable = CType(importar.Dgv.DataSource, DataTable)
+            lista.Rows(0)("Apellidos") = "VARIOS"
+            ' A cell emptied in the list stops the import at its row
+            lista.Rows(1)("Direccion") = DBNull.Value
+            importar.Button1.PerformClick()
+            Assert.Equal(pacientes, Valor("SELECT COUNT(*) FROM PACIENTES"))
+            ' Given again, on a patient table that is empty
+            lista.Rows(1)("Direccion") = "MAYOR 1"
+            bd.EjecutarComando(ModuleMain.ccMain, "DELETE FROM PACIENTES", Nothing, False)
+            importar.Button1.PerformClick()
+        End Using
+        Assert.Equal(2L, Valor("SELECT COUNT(*) FROM PACIENTES"))
+    End Sub
+
+    <Fact>
     Public Sub LaFacturaDelOdontograma_QuedaApuntadaEnSusTratamientos()
         Assert.True(GesFacProMini.ModuleMain.ActualizarUsuario(New GesFacProMini.ClassEntidadUsuario With {.Id = 1, .Nombre = "DR. DEMO", .Clave = "demo", .Acceso = True, .Activo = True}))
         Assert.Equal("OK", GesFacProMini.ModuleMain.InicializarGesFacProMini())

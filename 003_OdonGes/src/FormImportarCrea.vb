@@ -7,6 +7,7 @@ Public Class FormImportarCrea
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         Me.Cursor = Cursors.WaitCursor
+        Dim ob As ClassBD = Nothing
 
         Try
             If Button1.Text = "Continuar" Then
@@ -300,14 +301,14 @@ Public Class FormImportarCrea
                 Application.DoEvents()
 
                 'Eliminar todos los pacientes en este punto
-                Dim ob As New ClassBD
-                ' Every row was checked above before this point, so a bad row is caught while
-                ' PACIENTES still holds its old records. From here on, the old patients are gone
-                ' whether or not the inserts that follow succeed.
+                ob = New ClassBD
+                ' The delete opens the transaction that the inserts below share, so the old
+                ' patients go only when the last insert commits it; a failure rolls it back.
                 ob.comandoSql = "DELETE * FROM PACIENTES"
-                ob.respComando = ob.EjecutarComando(ccMain, ob.comandoSql, Nothing, False)
+                ob.respComando = ob.EjecutarComandoConTrasaccion(ob.comandoSql, False, Nothing, True, False, True, False, False)
 
-                If ob.respComando <= 0 Then
+                If ob.respComando < 0 Then
+                    ob.CerrarConexion(True, False)
                     Me.Cursor = Cursors.Default
                     Button1.Enabled = True
                     MsgBox("No se ha podido resetear el fichero de pacientes")
@@ -371,12 +372,9 @@ Public Class FormImportarCrea
                         .Add("@CuentaId", c.EntidadPaciente.PacienteCuentaId)
                     End With
 
-                    ' The first row, the rows in between and the last row each pass their own flag
-                    ' pattern. Because contador = 1 is tested first, a list of a single row only
-                    ' ever takes the first-row branch.
-                    If contador = 1 Then
-                        ob.respComando = ob.EjecutarComandoConTrasaccion(ob.comandoSql, True, ob.listaParametros, True, False, True, False, False)
-                    ElseIf contador >= total Then
+                    ' Every row runs in the delete's transaction; the last row commits it and closes
+                    ' the connection.
+                    If contador >= total Then
                         ob.respComando = ob.EjecutarComandoConTrasaccion(ob.comandoSql, True, ob.listaParametros, False, True, True, True, False)
                     Else
                         ob.respComando = ob.EjecutarComandoConTrasaccion(ob.comandoSql, True, ob.listaParametros, False, False, True, False, False)
@@ -438,12 +436,14 @@ Public Class FormImportarCrea
 
                     Close()
                 Else
+                    ob.CerrarConexion(True, False)
                     MsgBox("El proceso de importación ha fallado")
                     Close()
                 End If
             End If
 
         Catch ex As Exception
+            If ob IsNot Nothing Then ob.CerrarConexion(True, False)
             Button1.Enabled = True
             MsgBox(ex.Message)
         End Try
