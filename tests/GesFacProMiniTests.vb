@@ -258,6 +258,22 @@ Public Class FacturacionTests
     End Sub
 
     <Fact>
+    Public Sub Anticipos_BorradoUnoDeDosSoloDescuentaElSuyo()
+        Dim factura As ClassFactura = Grabada("0101", "0303").cFactura
+        Dim cobro As FormCobrosPagos = Abrir(New FormCobrosPagos With {.total = factura.entidad.Total, .pendiente = factura.entidad.Total,
+            .idDocumento = factura.entidad.Id, .titularId = 2, .esAnticipo = True})
+        For Each entregado As String In {"30", "20"}
+            Hijo(Of TextBox)(cobro, "TexEntregado").Text = entregado
+            Hijo(Of Button)(cobro, "ComAceptarOperacion").PerformClick()
+        Next
+        Dim asientos As DataGridView = Hijo(Of DataGridView)(cobro, "DGV")
+        asientos.CurrentCell = asientos.Rows.Cast(Of DataGridViewRow).First(Function(f) CSng(f.Cells("Importe").Value) = 20).Cells("Importe")
+        Respuesta = DialogResult.Yes
+        Hijo(Of Button)(cobro, "BtnBorrarFila").PerformClick()
+        Assert.Equal(30.0, CDbl(Bd("SELECT SUM(Debe) FROM ANTICIPOS_CLIENTES WHERE DocumentoId=@v0", factura.entidad.Id)))
+    End Sub
+
+    <Fact>
     Public Sub Cobro_EnEfectivoDeMasApuntaSoloLoPendienteYCierra()
         Dim factura As ClassFactura = Grabada("0101", "0303").cFactura
         Dim cobro As FormCobrosPagos = Abrir(New FormCobrosPagos With {.total = factura.entidad.Total, .pendiente = factura.entidad.Total,

@@ -435,12 +435,13 @@ salir:
 
         If ok Then
             If esAnticipo Then
-                ' Matches every ANTICIPOS_CLIENTES row of the document, not a single line.
-                comandoSql = "UPDATE ANTICIPOS_CLIENTES SET Debe=Debe-@pDebe WHERE DocumentoId=@pDocumentoId"
+                ' Only one of the document's advance rows, one that holds this amount.
+                comandoSql = "UPDATE ANTICIPOS_CLIENTES SET Debe=Debe-@pDebe WHERE Id IN (SELECT MAX(Id) FROM ANTICIPOS_CLIENTES WHERE DocumentoId=@pDocumentoId AND Abs(Debe)=@pImporte)"
 
                 listaParametros = New Dictionary(Of String, Object)
                 listaParametros.Add("@pDebe", importeMov)
                 listaParametros.Add("@pDocumentoId", idDocumento)
+                listaParametros.Add("@pImporte", Math.Abs(importeMov))
 
                 respComando = EjecutarComandoConTrasaccion()
 

@@ -335,10 +335,12 @@ Public Class ClassCobrosPagos
         If todoCorrecto Then
             If esAnticipo Then
                 ' --- Borrar el movimiento de la tabla de anticipos
-                comandoSql = "UPDATE ANTICIPOS_CLIENTES SET Debe=Debe-@pDebe WHERE DocumentoId=@pDocumentoId"
+                ' Only one of the document's advance rows, one that holds this amount.
+                comandoSql = "UPDATE ANTICIPOS_CLIENTES SET Debe=Debe-@pDebe WHERE Id IN (SELECT MAX(Id) FROM ANTICIPOS_CLIENTES WHERE DocumentoId=@pDocumentoId AND Abs(Debe)=@pImporte)"
                 listaParametros = New Dictionary(Of String, Object)
                 listaParametros.Add("@pDebe", importe)
                 listaParametros.Add("@pDocumentoId", idDocumento)
+                listaParametros.Add("@pImporte", Math.Abs(importe))
                 respComando = EjecutarComandoConTrasaccion(False, False, True, False, False, "")
                 If respComando <= 0 Then todoCorrecto = False
 
