@@ -312,7 +312,7 @@ Public Class ClassFactura
                     comandoSql = "UPDATE TARJETAS_REGALO SET Saldo=Saldo-@pImporte WHERE Id=@pId"
                     listaParametros = New Dictionary(Of String, Object)
                     With listaParametros
-                        .Add("@pImporte", Math.Abs(CInt(item.Item("Importe"))))
+                        .Add("@pImporte", Math.Abs(CSng(item.Item("Importe"))))
                         .Add("@pId", CInt(item.Item("IdTarjetaRegalo")))
                     End With
                     respComando = EjecutarComandoConTrasaccion(False, False, True)
@@ -852,15 +852,16 @@ Public Class ClassFactura
 
                 'actualizar saldos del cliente
                 If entidad.IdCliente > 0 Then
-                    ' On a customer change, the new customer receives the previously committed
-                    ' Total and Pendiente, and the step below removes them from the old customer.
-                    ' Moving to a cash sale (IdCliente 0) only performs that removal.
-                    If idClienteOld > 0 Then
+                    ' On a customer change, also from a cash sale (idClienteOld 0), the new customer
+                    ' receives the new Total and Pendiente, and the step below removes the
+                    ' previously committed ones from the old customer. Moving to a cash sale
+                    ' (IdCliente 0) only performs that removal.
+                    If idClienteOld > 0 Or cliente Then
                         comandoSql = "UPDATE CLIENTES SET ImporteFacturado=ImporteFacturado+@pImporteFacturado, ImportePendiente=ImportePendiente+@pImportePendiente WHERE Id=@pId"
                         listaParametros = New Dictionary(Of String, Object)
                         With listaParametros
-                            .Add("@pImporteFacturado", entidadOld.Total)
-                            .Add("@pImportePendiente", entidadOld.Pendiente)
+                            .Add("@pImporteFacturado", entidad.Total)
+                            .Add("@pImportePendiente", entidad.Pendiente)
                             .Add("@pId", entidad.IdCliente)
                         End With
                         respComando = EjecutarComandoConTrasaccion(False, False, True)
