@@ -84,6 +84,19 @@ Public Module Entorno
         Xdotool("mousemove --window " & ventanaBoton & " 10 5 click 1")
     End Sub
 
+    ''' <summary>Runs accion on the window of type T as soon as it is on screen (a modal dialog the code opens and waits for).</summary>
+    Public Sub AlAbrirse(Of T As Windows.Forms.Form)(accion As Action(Of T))
+        Dim reloj As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler reloj.Tick,
+            Sub()
+                Dim abierto As T = Windows.Forms.Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
+                If abierto Is Nothing Then Return
+                reloj.Dispose()
+                accion(abierto)
+            End Sub
+        reloj.Start()
+    End Sub
+
     ''' <summary>The answer the message boxes get: None closes them; a test that must answer Yes sets it and puts it back.</summary>
     Public Respuesta As Windows.Forms.DialogResult = Windows.Forms.DialogResult.None
 

@@ -136,22 +136,17 @@ Public Class FacturacionOdonGesTests
         GetType(ModuleMain).GetMethod("CrearLineasTraspaso", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
         ModuleMain.UsuarioApp = New ClassEntidadUsuario With {.Id = 1}
 
-        Using odonto As New FormOdontograma With {.Paciente = "FERNANDEZ MEJIAS, LUISA", .PacienteId = 1, .TitularId = 1},
-              grabarYCerrar As New Windows.Forms.Timer With {.Interval = 200}
+        Using odonto As New FormOdontograma With {.Paciente = "FERNANDEZ MEJIAS, LUISA", .PacienteId = 1, .TitularId = 1}
             odonto.Show()
             For Each fila As DataGridViewRow In odonto.DGV.Rows
                 fila.Cells("fac").Value = CInt(fila.Cells("Id_tratamiento").Value) <> 2
             Next
             ' The invoice the button opens: saved and closed as its user does
-            AddHandler grabarYCerrar.Tick,
-                Sub()
-                    Dim factura As GesFacProMini.FormDFactura = Application.OpenForms.OfType(Of GesFacProMini.FormDFactura).FirstOrDefault
-                    If factura Is Nothing OrElse Not factura.Visible Then Return
-                    grabarYCerrar.Stop()
+            AlAbrirse(Of GesFacProMini.FormDFactura)(
+                Sub(factura)
                     CType(factura.Controls.Find("ButtonGrabar", True)(0), Button).PerformClick()
                     factura.Close()
-                End Sub
-            grabarYCerrar.Start()
+                End Sub)
             odonto.BtnFacturar.PerformClick()
             ' The invoiced rows show their invoice in the grid
             Assert.True(odonto.DGV.Columns("Id_documento").Visible)

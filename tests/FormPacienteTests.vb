@@ -60,18 +60,6 @@ Public Class FormPacienteTests
         Return bd.EjecutarEscalar(ModuleMain.ccMain, sql, New Dictionary(Of String, Object) From {{"@p1", cp}})
     End Function
 
-    ''' <summary>Runs accion on the window of type T as soon as it is on screen (a modal dialog the code opens).</summary>
-    Private Shared Sub AlAbrirse(Of T As Windows.Forms.Form)(accion As Action(Of T))
-        Dim reloj As New Windows.Forms.Timer With {.Interval = 100}
-        AddHandler reloj.Tick, Sub()
-                                   Dim ventana As T = Windows.Forms.Application.OpenForms.OfType(Of T).FirstOrDefault
-                                   If ventana Is Nothing OrElse Not ventana.Visible Then Return
-                                   reloj.Dispose()
-                                   accion(ventana)
-                               End Sub
-        reloj.Start()
-    End Sub
-
     <Fact>
     Public Sub LaBusquedaPorApellidosEncuentraAlPacienteConLasColumnasDeLaLista()
         NuevoPaciente("PEREZ LOPEZ", "ANA", #3/15/1990#)

@@ -277,16 +277,12 @@ Public Class FacturacionTests
     Public Sub FacturaGrabada_OtroTitularSeLlevaSuTotalNuevo()
         Dim editor As FormDFactura = Grabada("0101")
         ' In the customer list that opens, the cash customer picked
-        Dim reloj As New Timer With {.Interval = 200}
-        AddHandler reloj.Tick, Sub()
-                                   Dim clientes As FormClientes = Application.OpenForms.OfType(Of FormClientes).FirstOrDefault(Function(f) f.Visible)
-                                   If clientes Is Nothing Then Return
-                                   reloj.Stop()
-                                   Dim lista As DataGridView = Hijo(Of DataGridView)(clientes, "Dgv")
-                                   lista.CurrentCell = lista.Rows.Cast(Of DataGridViewRow).First(Function(f) CInt(f.Cells("Id").Value) = 1).Cells("NombreRazon")
-                                   Hijo(Of Button)(clientes, "ButtonCaptura").PerformClick()
-                               End Sub
-        reloj.Start()
+        AlAbrirse(Of FormClientes)(
+            Sub(clientes)
+                Dim lista As DataGridView = Hijo(Of DataGridView)(clientes, "Dgv")
+                lista.CurrentCell = lista.Rows.Cast(Of DataGridViewRow).First(Function(f) CInt(f.Cells("Id").Value) = 1).Cells("NombreRazon")
+                Hijo(Of Button)(clientes, "ButtonCaptura").PerformClick()
+            End Sub)
         Hijo(Of Button)(editor, "ButtonSeleccionarCliente").PerformClick()
         ' Without the 10 % off: 40 less the 15 % IRPF
         Assert.Equal(34.0, CDbl(Bd("SELECT ImporteFacturado FROM CLIENTES WHERE Id=@v0", 1)), 2)

@@ -44,19 +44,6 @@ Public Class MenusOdonGesTests
         Return rejilla.Rows.Cast(Of DataGridViewRow).First(Function(f) CStr(f.Cells(columna).Value) = valor).Index
     End Function
 
-    ''' <summary>When a T shows (a dialog its caller waits for), acts on it as its user does.</summary>
-    Private Shared Sub AlAbrirse(Of T As Form)(accion As Action(Of T))
-        Dim reloj As New Windows.Forms.Timer With {.Interval = 200}
-        AddHandler reloj.Tick,
-            Sub()
-                Dim abierto As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
-                If abierto Is Nothing Then Return
-                reloj.Stop()
-                accion(abierto)
-            End Sub
-        reloj.Start()
-    End Sub
-
     <Fact>
     Public Sub AseguradorasYTiposDeDocumento_LoQueSeEscribiaAlCerrar_SeGuardaYSeRecarga()
         Sql("INSERT INTO ASEGURADORAS (Aseguradora) VALUES ('SANITAS')")
