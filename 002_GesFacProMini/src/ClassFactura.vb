@@ -852,7 +852,7 @@ Public Class ClassFactura
 
                 'actualizar saldos del cliente
                 If entidad.IdCliente > 0 Then
-                    ' On a customer change, also from a cash sale (idClienteOld 0), the new customer
+                    ' On a customer change, also from none (idClienteOld 0), the new customer
                     ' receives the new Total and Pendiente, and the step below removes the
                     ' previously committed ones from the old customer. Moving to a cash sale
                     ' (IdCliente 0) only performs that removal.
